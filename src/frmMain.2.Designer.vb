@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuAutoFit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMinimizeToTray As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMinimizeToTraySeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSaveLastCryption As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusLabelSelected As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ContextMenuKeyViewer As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ContextMenuSelectAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuInsertRow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuAddRow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuCutKey As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuCopyKey As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuPasteKey As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuDeleteKey As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuAddSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuFixSort As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuCancelSort As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StandartToolBar As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolButtonCreate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStandartSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolButtonCut As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonPaste As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents KeyToolBar As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolButtonInsertRows As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonAddRows As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolButtonCutKey As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonCopyKey As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonPasteKey As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolButtonDeleteKey As System.Windows.Forms.ToolStripButton
+End Class

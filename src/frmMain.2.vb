@@ -1,0 +1,266 @@
+Imports System.Drawing
+Imports Microsoft.Win32
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolComboCrypt As System.Windows.Forms.ToolStripComboBox
+    Private Const defaultRowCount = 28
+    Private WithEvents KeyViewer As New newDataGridView
+    Private WithEvents myNotifyIcon As New NotifyIcon
+    Private WithEvents trayMenuExit As New ToolStripMenuItem
+    Private WithEvents trayMenuMinimize As New ToolStripMenuItem
+    ''' <summary>
+    ''' Registry.GetValue and SetValue need the full key path, including the HKEY_CURRENT_USER root
+    ''' name.
+    ''' </summary>
+    Dim registryPath As String = Registry.CurrentUser.ToString & "\SOFTWARE\" & Application.ProductName
+    Dim h_Scroll As HScrollBar
+    Dim v_Scroll As VScrollBar
+    Dim prevWindowState As Integer
+    Dim formLoaded As Boolean
+
+    Public Sub New()
+        InitializeComponent()
+
+        ' The program requires the en-US keyboard layout. If it is not installed, a message is
+        ' shown and End terminates the whole process before the form appears.
+        Dim keyboard As InputLanguage = InputLanguage.FromCulture(New System.Globalization.CultureInfo("en-US"))
+        If InputLanguage.InstalledInputLanguages.Contains(keyboard) Then
+            InputLanguage.CurrentInputLanguage = keyboard
+        Else
+            MyMsgBox.Show(My.Resources.NoInstalledENG, My.Resources.ErrorRun, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            End
+        End If
+
+        myKeyViewer = KeyViewer
+        KeyViewer.Visible = False
+        KeyViewer.ContextMenuStrip = Me.ContextMenuKeyViewer
+        ' This keeps the top tool strip panel at least 28 pixels tall, even when its toolbars are
+        ' hidden.
+        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, defaultRowCount)
+        For Each cryption As String In cryptions
+            If cryption <> Unknown Then ToolComboCrypt.Items.Add(cryption)
+        Next
+        ' Each registry option defaults to True when no value has been stored yet.
+        If CBool(Registry.GetValue(registryPath, "SaveLastCryption", True)) = True Then
+            ToolComboCrypt.SelectedItem = Registry.GetValue(registryPath, "Cryption", ToolComboCrypt.Items(0))
+        Else
+            ToolComboCrypt.SelectedItem = ToolComboCrypt.Items(0)
+        End If
+        ' This keeps references to the grid's own scroll bars, found among its child controls.
+        For Each KeyViewerControl As Control In KeyViewer.Controls
+            If TypeOf KeyViewerControl Is HScrollBar Then h_Scroll = CType(KeyViewerControl, HScrollBar)
+            If TypeOf KeyViewerControl Is VScrollBar Then v_Scroll = CType(KeyViewerControl, VScrollBar)
+        Next
+        FormAdjust()
+    End Sub
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ToolStripContainer1.ContentPanel.Controls.Add(KeyViewer)
+        formLoaded = True
+    End Sub
+
+    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        CreateNotifyIcon()
+    End Sub
+
+    ''' <summary>
+    ''' Every input language change is cancelled, so the layout set in the constructor stays active
+    ''' while this form has focus.
+    ''' </summary>
+    Private Sub frmMain_InputLanguageChanging(ByVal sender As Object, ByVal e As InputLanguageChangingEventArgs) Handles Me.InputLanguageChanging
+        e.Cancel = True
+    End Sub
+
+    Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+        FormSizeCorrection()
+    End Sub
+
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ' This acts only on real state changes. prevWindowState starts at 0, which is
+        ' FormWindowState.Normal.
+        If Me.WindowState <> prevWindowState Then
+            If Me.WindowState = FormWindowState.Minimized Then
+                ' With tray minimising on, the minimised window leaves the taskbar and is reached
+                ' through the notification icon.
+                If mnuMinimizeToTray.Checked = True Then Me.ShowInTaskbar = False
+            Else
+                If mnuMinimizeToTray.Checked = True Then Me.ShowInTaskbar = True
+                WriteInRegistryFormState()
+            End If
+            prevWindowState = Me.WindowState
+            ' The tray item is found by its Name, so CreateNotifyIcon must give it the name
+            ' "trayMenuMinimize".
+            myNotifyIcon.ContextMenuStrip.Items("trayMenuMinimize").Text = IIf((WindowState = FormWindowState.Minimized), My.Resources.TrayMenuRestore, My.Resources.TrayMenuMinimize)
+        End If
+    End Sub
+
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        Dim cancel As Boolean = False
+        ' An enabled Save item is what marks unsaved changes. FileClose can set cancel to keep the
+        ' form open.
+        If mnuSave.Enabled Then FileClose(cancel)
+        If cancel Then
+            e.Cancel = True
+        Else
+            ' A minimised state is never stored, so the next start does not open minimised.
+            If Me.WindowState <> FormWindowState.Minimized Then WriteInRegistryFormState()
+            WriteInRegistryFormSize()
+            ' Disposing the icon removes it from the notification area straight away.
+            myNotifyIcon.Dispose()
+        End If
+    End Sub
+
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Me.Dispose()
+    End Sub
+
+    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        ' The option checks are reloaded from the registry each time the form is activated.
+        mnuAutoFit.Checked = CBool(Registry.GetValue(registryPath, "AutoFit", True))
+        mnuMinimizeToTray.Checked = CBool(Registry.GetValue(registryPath, "MinimizeToTray", True))
+        mnuSaveLastCryption.Checked = CBool(Registry.GetValue(registryPath, "SaveLastCryption", True))
+    End Sub
+
+    Private Sub frmMain_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+        ' This commits any cell still being edited when the window loses focus, so the change
+        ' reaches the grid.
+        KeyViewer.EndEdit()
+    End Sub
+
+    Private Sub frmMain_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.TextChanged
+        Dim toolTipText As String = Application.ProductName & " " & Application.ProductVersion
+        Dim FormTitle As String = My.Resources.NewKeyFile
+        If myOpenFile Is Nothing Then
+            If Mid(Text, 1, FormTitle.Length) = FormTitle Then toolTipText &= vbLf & FormTitle
+        Else
+            toolTipText &= vbLf & myOpenFile.SafeFileName
+        End If
+        ' NotifyIcon.Text accepts at most 63 characters. Longer text is cut to 60 characters plus
+        ' "...", which is exactly 63.
+        If toolTipText.Length > 63 Then toolTipText = Mid(toolTipText, 1, 60) & "..."
+        myNotifyIcon.Text = toolTipText
+
+    End Sub
+
+    Private Sub KeyViewer_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles KeyViewer.CellEndEdit
+        ChangeMenu()
+    End Sub
+
+    Private Sub KeyViewer_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles KeyViewer.CellValueChanged
+        ' Changes made while filtering do not mark the file dirty. Row index -1 means a header
+        ' cell, which is not key data.
+        If Not filtering Then
+            If e.RowIndex > -1 Then mnuSave.Enabled = True
+        End If
+    End Sub
+
+    Private Sub KeyViewer_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles KeyViewer.EditingControlShowing
+        e.Control.ContextMenuStrip = Me.ContextMenuKeyViewer
+        ChangeMenu()
+    End Sub
+
+    Private Sub KeyViewer_PreviewKeyDown(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs) Handles KeyViewer.PreviewKeyDown
+        ' Ctrl+Tab moves to the cryption combo and Ctrl+Shift+Tab moves to the main menu.
+        If e.Control AndAlso e.KeyCode = Keys.Tab Then
+            If e.Shift Then
+                MainMenu.Focus()
+                MainMenu.Items(0).Select()
+            Else
+                KeyToolBar.Focus()
+                ToolComboCrypt.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub KeyViewer_RowsRemoved(ByVal sender As Object, ByVal e As DataGridViewRowsRemovedEventArgs) Handles KeyViewer.RowsRemoved
+        If Not filtering Then mnuSave.Enabled = True
+    End Sub
+
+    Private Sub KeyViewer_SelectedRangesChanged() Handles KeyViewer.SelectedRangesChanged
+        ChangeMenu()
+        StatusLabelSelected.Text = My.Resources.SelectedKeys & CStr(KeyViewer.selectedRanges.Count)
+    End Sub
+
+    Private Sub KeyViewer_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles KeyViewer.VisibleChanged
+        '*** Menu
+        mnuSave.Visible = KeyViewer.Visible
+        mnuSaveAs.Visible = KeyViewer.Visible
+        mnuSaveAsSeparator.Visible = KeyViewer.Visible
+        mnuSaveCryption.Visible = KeyViewer.Visible
+        mnuSaveCryptionSeparator.Visible = KeyViewer.Visible
+        ' Print is hidden whether or not the grid is visible.
+        mnuPrint.Visible = False
+        mnuPrintSeparator.Visible = False
+        mnuClose.Visible = KeyViewer.Visible
+        mnuCloseSeparator.Visible = KeyViewer.Visible
+        mnuEdit.Visible = KeyViewer.Visible
+        mnuTools.Visible = KeyViewer.Visible
+        '*** End Menu
+
+        '*** Toolbars
+        KeyToolBar.Visible = KeyViewer.Visible
+        ToolButtonCut.Visible = KeyViewer.Visible
+        ToolButtonCopy.Visible = KeyViewer.Visible
+        ToolButtonPaste.Visible = KeyViewer.Visible
+        ToolButtonDelete.Visible = KeyViewer.Visible
+        ToolStandartSeparator.Visible = KeyViewer.Visible
+        ToolButtonSave.Visible = KeyViewer.Visible
+        ToolButtonPrint.Visible = False
+        '*** End Toolbar
+
+        StatusLabelSelected.Visible = KeyViewer.Visible
+    End Sub
+
+    Private Sub StandartToolBar_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles StandartToolBar.LostFocus
+        StandartToolBar.Refresh()
+    End Sub
+
+    Private Sub KeyToolBar_PreviewKeyDown(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs) Handles KeyToolBar.PreviewKeyDown
+        ' Ctrl+Shift+Tab from the key toolbar returns focus to the grid.
+        If e.Control And e.Shift And e.KeyCode = Keys.Tab Then KeyViewer.Focus()
+    End Sub
+
+    Private Sub ToolComboCrypt_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles ToolComboCrypt.DropDownClosed
+        ' Focus goes back to the grid once a cryption has been chosen.
+        myKeyViewer.Focus()
+    End Sub
+
+    Private Sub ToolComboCrypt_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ToolComboCrypt.SelectedIndexChanged
+        Dim TextAll As String
+        Dim IndexCut As Integer
+        ' Tag holds the cryption last applied. Reselecting the same entry does nothing.
+        If Not ToolComboCrypt.Text = ToolComboCrypt.Tag Then
+            If ToolComboCrypt.Text = My.Resources.BISS Then
+                KeyViewer.ColumnFreq.Visible = True
+                ' In BISS mode the name and frequency share 24 characters, with one left for a
+                ' separator. For example, a frequency limit of 8 leaves 15 for the name.
+                KeyViewer.ColumnName.MaxInputLength = 24 - KeyViewer.ColumnFreq.MaxInputLength - 1
+                KeyViewer.ColumnName.MinimumWidth = 176 - KeyViewer.ColumnFreq.MinimumWidth + 2
+            Else
+                KeyViewer.ColumnFreq.Visible = False
+                KeyViewer.ColumnName.MaxInputLength = 24
+                KeyViewer.ColumnName.MinimumWidth = 176
+            End If
+            ' Setting SelectedItem in the constructor raises this handler before Load. The
+            ' formLoaded guard keeps that first selection from writing back to the registry.
+            If formLoaded Then Registry.SetValue(registryPath, "Cryption", ToolComboCrypt.Text)
+            currentCryption = ToolComboCrypt.Text
+            TextAll = My.Resources.MainMenu_mnuSaveAs
+            ' This inserts the cryption before the last word, keeping the space. For example,
+            ' "Save as file" with BISS becomes "Save as BISS file". The resource text must contain
+            ' a space.
+            IndexCut = InStrRev(TextAll, " ")
+            mnuSaveCryption.Text = Mid(TextAll, 1, IndexCut) & currentCryption & Mid(TextAll, IndexCut)
+            TextAll = My.Resources.MainMenu_mnuLoadKeysFromFile
+            ' Here the cryption goes after the first word instead.
+            IndexCut = InStr(TextAll, " ")
+            mnuLoadKeysFromFile.Text = Mid(TextAll, 1, IndexCut) & currentCryption & Mid(TextAll, IndexCut)
+            KeyViewer.Write()
+            ToolComboCrypt.Tag = currentCryption
+        End If
+    End Sub
+
+End Class
