@@ -1,5 +1,5 @@
 Module KeyViever
-    Public myKeyViewer As DataGridView = frmMain.KeyViewer
+    Public myKeyViewer As DataGridView
     Public ranges() As Range = Nothing
     Public editMode As Boolean = False
     Public buffKeyStr() As String = New String() {}

@@ -23,6 +23,13 @@ Partial Public Class frmMain
 
     Public Sub New()
         InitializeComponent()
+        Text = Application.ProductName
+        mnuSave.Enabled = False
+        MenuTexts(MainMenu.Items)
+        ' The context menu lists the Edit items, position for position.
+        For index As Integer = 0 To ContextMenuKeyViewer.Items.Count - 1
+            ContextMenuKeyViewer.Items(index).Text = mnuEdit.DropDownItems(index).Text
+        Next
 
         ' The program requires the en-US keyboard layout. If it is not installed, a message is
         ' shown and End terminates the whole process before the form appears.
@@ -261,6 +268,114 @@ Partial Public Class frmMain
             KeyViewer.Write()
             ToolComboCrypt.Tag = currentCryption
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Each main menu item takes its text from the resource MainMenu_&lt;item name&gt;.
+    ''' </summary>
+    Private Sub MenuTexts(ByVal items As ToolStripItemCollection)
+        For Each item As ToolStripItem In items
+            If TypeOf item Is ToolStripMenuItem Then
+                item.Text = My.Resources.ResourceManager.GetString("MainMenu_" & item.Name)
+                MenuTexts(CType(item, ToolStripMenuItem).DropDownItems)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Enables the Edit items, their context menu and toolbar twins from the state they act on:
+    ''' an open editor, the current entry, the selected entries and a sort in force.
+    ''' </summary>
+    Friend Sub ChangeMenu()
+        Dim editing As Boolean = KeyViewer.IsCurrentCellInEditMode
+        Dim hasRange As Boolean = KeyViewer.CurrentRange IsNot Nothing AndAlso Not editing
+        Dim selected As Boolean = KeyViewer.selectedRanges.Count > 0 AndAlso Not editing
+        Dim sorted As Boolean = KeyViewer.sorted_Column <> 0 OrElse KeyViewer.sort_Order <> SortOrder.Ascending
+
+        mnuSelectAll.Enabled = editing OrElse hasRange
+        mnuCut.Enabled = editing OrElse selected
+        mnuCopy.Enabled = mnuCut.Enabled
+        mnuDelete.Enabled = mnuCut.Enabled
+        mnuInsertRows.Enabled = Not editing
+        mnuAddRows.Enabled = Not editing
+        mnuCutKeys.Enabled = hasRange
+        mnuCopyKeys.Enabled = hasRange
+        mnuPasteKeys.Enabled = hasRange
+        mnuDeleteKeys.Enabled = selected
+        mnuAddSymbol.Enabled = hasRange OrElse (editing AndAlso KeyViewer.CurrentCell.OwningColumn Is KeyViewer.ColumnName)
+        mnuFixSort.Enabled = sorted AndAlso Not editing
+        mnuCancelSort.Enabled = mnuFixSort.Enabled
+
+        For index As Integer = 0 To ContextMenuKeyViewer.Items.Count - 1
+            ContextMenuKeyViewer.Items(index).Enabled = mnuEdit.DropDownItems(index).Enabled
+        Next
+        ToolButtonCut.Enabled = mnuCut.Enabled
+        ToolButtonCopy.Enabled = mnuCopy.Enabled
+        ToolButtonDelete.Enabled = mnuDelete.Enabled
+        ToolButtonInsertRows.Enabled = mnuInsertRows.Enabled
+        ToolButtonAddRows.Enabled = mnuAddRows.Enabled
+        ToolButtonCutKey.Enabled = mnuCutKeys.Enabled
+        ToolButtonCopyKey.Enabled = mnuCopyKeys.Enabled
+        ToolButtonPasteKey.Enabled = mnuPasteKeys.Enabled
+        ToolButtonDeleteKey.Enabled = mnuDeleteKeys.Enabled
+    End Sub
+
+    ''' <summary>
+    ''' Restores the window's size, place and state as they were last closed, then fits its width.
+    ''' </summary>
+    Private Sub FormAdjust()
+        If Registry.GetValue(registryPath, "Width", Nothing) IsNot Nothing Then
+            StartPosition = FormStartPosition.Manual
+            Bounds = New Rectangle(Registry.GetValue(registryPath, "Left", Left), Registry.GetValue(registryPath, "Top", Top), _
+                                   Registry.GetValue(registryPath, "Width", Width), Registry.GetValue(registryPath, "Height", Height))
+        End If
+        WindowState = Registry.GetValue(registryPath, "WindowState", FormWindowState.Normal)
+        ' Restoring the state is no change of it, so frmMain_Resize leaves it alone.
+        prevWindowState = WindowState
+        mnuAutoFit.Checked = CBool(Registry.GetValue(registryPath, "AutoFit", True))
+        FormSizeCorrection()
+    End Sub
+
+    ''' <summary>
+    ''' With Auto fit checked, the window's width follows the grid's columns and its vertical
+    ''' scroll bar when that is shown.
+    ''' </summary>
+    Private Sub FormSizeCorrection()
+        If mnuAutoFit.Checked AndAlso WindowState = FormWindowState.Normal Then
+            Dim columnsWidth As Integer = 0
+            For Each column As DataGridViewColumn In KeyViewer.Columns
+                If column.Visible Then columnsWidth += column.MinimumWidth
+            Next
+            If v_Scroll IsNot Nothing AndAlso v_Scroll.Visible Then columnsWidth += v_Scroll.Width
+            Width += columnsWidth - ClientSize.Width
+        End If
+    End Sub
+
+    Private Sub WriteInRegistryFormState()
+        Registry.SetValue(registryPath, "WindowState", CInt(WindowState))
+    End Sub
+
+    Private Sub WriteInRegistryFormSize()
+        ' A maximised or minimised window keeps the bounds it had before.
+        Dim formBounds As Rectangle = IIf(WindowState = FormWindowState.Normal, Bounds, RestoreBounds)
+        Registry.SetValue(registryPath, "Left", formBounds.Left)
+        Registry.SetValue(registryPath, "Top", formBounds.Top)
+        Registry.SetValue(registryPath, "Width", formBounds.Width)
+        Registry.SetValue(registryPath, "Height", formBounds.Height)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the tray icon. Its menu holds trayMenuMinimize, which frmMain_Resize finds by name,
+    ''' and trayMenuExit.
+    ''' </summary>
+    Private Sub CreateNotifyIcon()
+        trayMenuMinimize.Name = "trayMenuMinimize"
+        trayMenuMinimize.Text = My.Resources.TrayMenuMinimize
+        trayMenuExit.Text = My.Resources.TrayMenuExit
+        myNotifyIcon.ContextMenuStrip = New ContextMenuStrip(components)
+        myNotifyIcon.ContextMenuStrip.Items.AddRange(New ToolStripItem() {trayMenuMinimize, trayMenuExit})
+        myNotifyIcon.Icon = Icon
+        myNotifyIcon.Visible = True
     End Sub
 
 End Class

@@ -1,6 +1,9 @@
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
+    ' Holds the components that InitializeComponent creates, such as ContextMenuKeyViewer.
+    Private components As System.ComponentModel.IContainer
+
     'Примечание: следующая процедура является обязательной для конструктора форм Windows Forms
     'Для ее модификации используйте конструктор форм Windows Form. 
     'Не изменяйте ее в редакторе исходного кода.
