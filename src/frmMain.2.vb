@@ -288,7 +288,10 @@ Partial Public Class frmMain
     ''' </summary>
     Friend Sub ChangeMenu()
         Dim editing As Boolean = KeyViewer.IsCurrentCellInEditMode
-        Dim hasRange As Boolean = KeyViewer.CurrentRange IsNot Nothing AndAlso Not editing
+        ' While rows are added or removed, the current row may have no range yet or any more.
+        Dim currentRow As DataGridViewRow = KeyViewer.CurrentRow
+        Dim hasRange As Boolean = currentRow IsNot Nothing AndAlso currentRow.Tag IsNot Nothing AndAlso _
+                                  currentRow.Tag < ReadFile.ranges.Count AndAlso Not editing
         Dim selected As Boolean = KeyViewer.selectedRanges.Count > 0 AndAlso Not editing
         Dim sorted As Boolean = KeyViewer.sorted_Column <> 0 OrElse KeyViewer.sort_Order <> SortOrder.Ascending
 
@@ -376,6 +379,136 @@ Partial Public Class frmMain
         myNotifyIcon.ContextMenuStrip.Items.AddRange(New ToolStripItem() {trayMenuMinimize, trayMenuExit})
         myNotifyIcon.Icon = Icon
         myNotifyIcon.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Asks whether to save the unsaved changes: Yes saves them, No drops them, and Cancel (or a
+    ''' save that did not happen) sets cancel.
+    ''' </summary>
+    Friend Sub FileClose(ByRef cancel As Boolean)
+        If mnuSave.Enabled Then
+            Select Case MyMsgBox.Show(My.Resources.SaveChanges, Application.ProductName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+                Case DialogResult.Yes
+                    FileSave()
+                    cancel = mnuSave.Enabled
+                Case DialogResult.Cancel
+                    cancel = True
+            End Select
+        End If
+    End Sub
+
+    ''' <summary>Shows ReadKeys.keyStrings as the unchanged list of openFile, Nothing for a new list.</summary>
+    Private Sub ShowKeyList(ByVal openFile As OpenFileDialog)
+        myOpenFile = openFile
+        KeyViewer.Write()
+        mnuSave.Enabled = False
+        SetTitle()
+    End Sub
+
+    Private Sub SetTitle()
+        Text = If(myOpenFile Is Nothing, My.Resources.NewKeyFile, myOpenFile.SafeFileName) & " - " & Application.ProductName
+    End Sub
+
+    Private Sub mnuCreate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCreate.Click, ToolButtonCreate.Click
+        Dim cancel As Boolean
+        FileClose(cancel)
+        If Not cancel Then
+            ReadKeys.keyStrings.Clear()
+            ShowKeyList(Nothing)
+        End If
+    End Sub
+
+    Private Sub mnuOpen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpen.Click, ToolButtonOpen.Click
+        Dim cancel As Boolean
+        Dim openFile As New OpenFileDialog With {.Filter = My.Resources.KeyFileFilter}
+        FileClose(cancel)
+        If Not cancel AndAlso openFile.ShowDialog() = DialogResult.OK Then
+            myStream = openFile.OpenFile()
+            Try
+                ReadKeys.keyStrings = New Xml.Serialization.XmlSerializer(GetType(List(Of KeyString))).Deserialize(myStream)
+                ShowKeyList(openFile)
+            Catch ex As Exception
+                MyMsgBox.Show(My.Resources.FileNotRead & vbCrLf & openFile.FileName, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                myStream.Close()
+                myStream = Nothing
+            End Try
+        End If
+    End Sub
+
+    Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSave.Click, ToolButtonSave.Click
+        FileSave()
+    End Sub
+
+    ''' <summary>Writes the list to the open file, or asks for a file when the list is new.</summary>
+    Private Sub FileSave()
+        If myOpenFile Is Nothing Then
+            FileSaveAs()
+        Else
+            KeyViewer.EndEdit()
+            Using stream As IO.Stream = IO.File.Create(myOpenFile.FileName)
+                Call New Xml.Serialization.XmlSerializer(GetType(List(Of KeyString))).Serialize(stream, ReadKeys.keyStrings)
+            End Using
+            mnuSave.Enabled = False
+        End If
+    End Sub
+
+    Private Sub mnuSaveAs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSaveAs.Click
+        FileSaveAs()
+    End Sub
+
+    ''' <summary>Saves the list to the file chosen, which becomes the open file.</summary>
+    Private Sub FileSaveAs()
+        Dim saveFile As New SaveFileDialog With {.Filter = My.Resources.KeyFileFilter}
+        If saveFile.ShowDialog() = DialogResult.OK Then
+            myOpenFile = New OpenFileDialog With {.FileName = saveFile.FileName}
+            FileSave()
+            SetTitle()
+        End If
+    End Sub
+
+    ''' <summary>Writes the shown cryption's entries to a text file, in the layout Copy writes.</summary>
+    Private Sub mnuSaveCryption_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSaveCryption.Click
+        Dim saveFile As New SaveFileDialog With {.Filter = My.Resources.TextFileFilter}
+        KeyViewer.EndEdit()
+        If saveFile.ShowDialog() = DialogResult.OK Then IO.File.WriteAllText(saveFile.FileName, KeyViewer.RangesText(ReadFile.ranges))
+    End Sub
+
+    Private Sub mnuClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuClose.Click
+        Dim cancel As Boolean
+        FileClose(cancel)
+        If Not cancel Then
+            ReadKeys.keyStrings.Clear()
+            ShowKeyList(Nothing)
+            KeyViewer.Visible = False
+            Text = Application.ProductName
+        End If
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExit.Click, trayMenuExit.Click
+        Close()
+    End Sub
+
+    ''' <summary>Prints the shown cryption's entries, in the layout Copy writes, from a preview.</summary>
+    Private Sub mnuPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPrint.Click, ToolButtonPrint.Click
+        Dim lines() As String = Split(KeyViewer.RangesText(ReadFile.ranges), vbCrLf)
+        Dim lineIndex As Integer = 0
+        Dim document As New Printing.PrintDocument
+        AddHandler document.BeginPrint, Sub() lineIndex = 0
+        AddHandler document.PrintPage, Sub(printSender As Object, page As Printing.PrintPageEventArgs)
+                                           Dim y As Single = page.MarginBounds.Top
+                                           Dim lineHeight As Single = KeyViewer.DefaultCellStyle.Font.GetHeight(page.Graphics)
+                                           While lineIndex < lines.Length AndAlso y + lineHeight <= page.MarginBounds.Bottom
+                                               page.Graphics.DrawString(lines(lineIndex), KeyViewer.DefaultCellStyle.Font, Brushes.Black, page.MarginBounds.Left, y)
+                                               y += lineHeight
+                                               lineIndex += 1
+                                           End While
+                                           page.HasMorePages = lineIndex < lines.Length
+                                       End Sub
+        KeyViewer.EndEdit()
+        Using preview As New PrintPreviewDialog With {.Document = document}
+            preview.ShowDialog()
+        End Using
     End Sub
 
 End Class

@@ -220,7 +220,7 @@ Public Class newDataGridView : Inherits DataGridView
         End If
 
         ' An empty grid still raises the event so listeners see that nothing is selected.
-        If Rows.GetRowCount(DataGridViewElementStates.None) = 0 Then
+        If Rows.GetRowCount(DataGridViewElementStates.Visible) = 0 Then
             RaiseEvent SelectedRangesChanged()
         Else
             ' selectedRanges keeps ranges in the order they became selected. The event is raised
@@ -322,8 +322,8 @@ Public Class newDataGridView : Inherits DataGridView
         Dim processed As Boolean
         Dim topRowIndex, lastRowIndex As Integer
 
-        If Rows.GetRowCount(DataGridViewElementStates.None) > 0 Then
-            lastRowIndex = Rows.GetLastRow(DataGridViewElementStates.None)
+        If Rows.GetRowCount(DataGridViewElementStates.Visible) > 0 Then
+            lastRowIndex = Rows.GetLastRow(DataGridViewElementStates.Visible)
             topRowIndex = Rows.GetFirstRow(DataGridViewElementStates.Selected)
             Dim bottomRowIndex As Integer = Rows.GetLastRow(DataGridViewElementStates.Selected)
             Dim keyData As New KeyEventArgs(ModifierKeys)
@@ -340,7 +340,7 @@ Public Class newDataGridView : Inherits DataGridView
                     ' editing.
                     If e.KeyCode = Keys.Return AndAlso CurrentCell.IsInEditMode Or _
                        CurrentCell.OwningColumn.ReadOnly Then
-                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.None, _
+                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.Visible, _
                                                     DataGridViewElementStates.None) AndAlso _
                                                     CurrentCell.IsInEditMode Then
                             ProcessHomeKey(e.KeyData)
@@ -489,7 +489,7 @@ Public Class newDataGridView : Inherits DataGridView
                         End If
 
                     Else
-                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.None, _
+                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.Visible, _
                                                     DataGridViewElementStates.None) Then
                             myKey = Keys.Home
                             processed = ProcessHomeKey(e.KeyData)
@@ -742,7 +742,7 @@ Public Class newDataGridView : Inherits DataGridView
                                     ' down or its first row going up.
                                     If e.Shift Then
                                         If myKey = Keys.Down Then
-                                            If rang Is prevRange AndAlso rang IsNot ReadFile.ranges(CInt(Rows(Rows.GetLastRow(DataGridViewElementStates.None)).Tag)) Then
+                                            If rang Is prevRange AndAlso rang IsNot ReadFile.ranges(CInt(Rows(Rows.GetLastRow(DataGridViewElementStates.Visible)).Tag)) Then
                                                 rang = ReadFile.ranges(CInt(Rows(rang.LastRowIndex + 1).Tag))
                                             End If
                                             rowIndex = rang.LastRowIndex
@@ -820,7 +820,7 @@ Public Class newDataGridView : Inherits DataGridView
                                         End If
 
                                     Else
-                                        For indx As Integer = prevRow.Index To Rows.GetLastRow(DataGridViewElementStates.None)
+                                        For indx As Integer = prevRow.Index To Rows.GetLastRow(DataGridViewElementStates.Visible)
 
                                             If Rows(indx).Tag <> prevRow.Tag AndAlso _
                                             Rows(indx).Selected Then shiftSelRows.Add(Rows(indx))
@@ -1310,7 +1310,7 @@ Public Class newDataGridView : Inherits DataGridView
                      cIndex = ColumnName.Index Then
                         rowIndex += 1
                         ' After the last range's Name there is no further row to tag.
-                        If rowIndex < Rows.GetRowCount(DataGridViewElementStates.None) Then
+                        If rowIndex < Rows.GetRowCount(DataGridViewElementStates.Visible) Then
                             Rows(rowIndex).Tag = sRng.RangeIndex
                         End If
                     End If
@@ -1359,7 +1359,7 @@ Public Class newDataGridView : Inherits DataGridView
     ''' </summary>
     Public Sub FixSort()
 
-        Dim rowsCount As Integer = Rows.GetRowCount(DataGridViewElementStates.None)
+        Dim rowsCount As Integer = Rows.GetRowCount(DataGridViewElementStates.Visible)
 
         If rowsCount > 0 Then
             sort_Order = SortOrder.Ascending
@@ -1391,7 +1391,7 @@ Public Class newDataGridView : Inherits DataGridView
     Public Sub RowFormating()
 
         Dim bl_color As Boolean
-        Dim rCount As Integer = Rows.GetRowCount(DataGridViewElementStates.None)
+        Dim rCount As Integer = Rows.GetRowCount(DataGridViewElementStates.Visible)
 
         If rCount > 0 Then
             Dim defColor As Color = DefaultCellStyle.BackColor
@@ -1427,7 +1427,7 @@ Public Class newDataGridView : Inherits DataGridView
                     ' Only key strings of the current cryption are shown. GetLastRow returns -1 on
                     ' an empty grid, so the first range starts at row 0.
                     If ReadKeys.keyStrings.Item(indx).Cryption = ReadKeys.currentCryption Then _
-                    AddInsertRange(indx, .Rows.GetLastRow(DataGridViewElementStates.None) + 1, ReadFile.ranges.Count, True, True)
+                    AddInsertRange(indx, .Rows.GetLastRow(DataGridViewElementStates.Visible) + 1, ReadFile.ranges.Count, True, True)
                 Next
 
                 OnSelectionChanged(EventArgs.Empty)
@@ -1453,7 +1453,7 @@ Public Class newDataGridView : Inherits DataGridView
             rangeIndex = ReadFile.ranges.Count
             keyIndex = ReadKeys.keyStrings.Count
             ReadKeys.keyStrings.Add(keyStr)
-            AddInsertRange(keyIndex, Rows.GetRowCount(DataGridViewElementStates.None), _
+            AddInsertRange(keyIndex, Rows.GetRowCount(DataGridViewElementStates.Visible), _
                            rangeIndex, True, False)
         Else
             With CurrentRange()
@@ -1580,7 +1580,7 @@ Public Class newDataGridView : Inherits DataGridView
 
         ' A non-zero row count asks how the paste should be applied, and an empty grid just
         ' appends.
-        If Rows.GetRowCount(DataGridViewElementStates.None) Then
+        If Rows.GetRowCount(DataGridViewElementStates.Visible) Then
 
             With frmPasteKeyString
                 If ReadFile.myStream Is Nothing Then
@@ -1595,9 +1595,9 @@ Public Class newDataGridView : Inherits DataGridView
                         With Me
                             ' After replacing the selection, new entries are appended only if the
                             ' current range was the last one. Otherwise they are inserted there.
-                            add = .CurrentRange.Index = .Rows(.Rows.GetLastRow(DataGridViewElementStates.None)).Tag
+                            add = .CurrentRange.Index = .Rows(.Rows.GetLastRow(DataGridViewElementStates.Visible)).Tag
                             RemoveSelectedRanges()
-                            If .Rows.GetRowCount(DataGridViewElementStates.None) = 0 Then
+                            If .Rows.GetRowCount(DataGridViewElementStates.Visible) = 0 Then
                                 sorted_Column = 0
                                 sort_Order = SortOrder.Ascending
                                 add = True
@@ -1754,8 +1754,6 @@ Public Class newDataGridView : Inherits DataGridView
     Public Sub Copy()
 
         Dim str As String = Nothing
-        Dim key As KeyString
-        Dim i As Integer
 
         With Me
 
@@ -1764,34 +1762,50 @@ Public Class newDataGridView : Inherits DataGridView
                 str = .EditingControl.Text
 
             Else
-                For Each rng As Range In selectedRanges
-
-                    key = rng.KeyString
-
-                    ' A blank line separates entries, and PasteRanges splits on it.
-                    If str <> Nothing Then str &= vbCrLf & vbCrLf
-
-                    ' One line per range: symbol, CA+ID, provider, type, index, the first 16 key
-                    ' characters, BISS frequency, name and ";". PasteRanges reads this exact
-                    ' layout.
-                    str += ReadKeys.FindCryptSymbol(ReadKeys.currentCryption) & " " & key.CA & key.ID & " " & _
-                          key.ProviderIdent & " " & key.Type & " " & key.Index & " " & Mid(key.Key, 1, 16) & " " & _
-                    CStr(IIf(ReadKeys.currentCryption = My.Resources.BISS, key.Frequency & " ", Nothing)) & _
-                    key.ProviderName & ";"
-
-                    For i = 1 To rng.RowCount - 1
-                        ' Each further row of the key is indented 20 characters so it lines up
-                        ' under the first key part.
-                        str += vbCrLf & Space(20) & Mid(key.Key, 16 * i + 1, 16)
-                    Next
-
-                Next
+                str = RangesText(selectedRanges)
             End If
         End With
 
         If str <> Nothing Then CopyTextToClipboard(str)
 
     End Sub
+
+
+    ''' <summary>
+    ''' The entries of the given ranges in the text layout that PasteRanges reads.
+    ''' </summary>
+    Public Function RangesText(ByVal textRanges As List(Of Range)) As String
+
+        Dim str As String = Nothing
+        Dim key As KeyString
+        Dim i As Integer
+
+        For Each rng As Range In textRanges
+
+            key = rng.KeyString
+
+            ' A blank line separates entries, and PasteRanges splits on it.
+            If str <> Nothing Then str &= vbCrLf & vbCrLf
+
+            ' One line per range: symbol, CA+ID, provider, type, index, the first 16 key
+            ' characters, BISS frequency, name and ";". PasteRanges reads this exact
+            ' layout.
+            str += ReadKeys.FindCryptSymbol(ReadKeys.currentCryption) & " " & key.CA & key.ID & " " & _
+                  key.ProviderIdent & " " & key.Type & " " & key.Index & " " & Mid(key.Key, 1, 16) & " " & _
+            CStr(IIf(ReadKeys.currentCryption = My.Resources.BISS, key.Frequency & " ", Nothing)) & _
+            key.ProviderName & ";"
+
+            For i = 1 To rng.RowCount - 1
+                ' Each further row of the key is indented 20 characters so it lines up
+                ' under the first key part.
+                str += vbCrLf & Space(20) & Mid(key.Key, 16 * i + 1, 16)
+            Next
+
+        Next
+
+        Return str
+
+    End Function
 
 
     ' # Copy of cryptokeys in current Range to clipboard

@@ -340,6 +340,30 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property SaveChanges() As String
+            Get
+                Return ResourceManager.GetString("SaveChanges")
+            End Get
+        End Property
+
+        Friend ReadOnly Property KeyFileFilter() As String
+            Get
+                Return ResourceManager.GetString("KeyFileFilter")
+            End Get
+        End Property
+
+        Friend ReadOnly Property TextFileFilter() As String
+            Get
+                Return ResourceManager.GetString("TextFileFilter")
+            End Get
+        End Property
+
+        Friend ReadOnly Property FileNotRead() As String
+            Get
+                Return ResourceManager.GetString("FileNotRead")
+            End Get
+        End Property
+
         Friend ReadOnly Property InsertRow() As Global.System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("InsertRow"), Global.System.Drawing.Bitmap)

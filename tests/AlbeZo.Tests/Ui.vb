@@ -83,6 +83,33 @@ Friend Module Ui
         End Get
     End Property
 
+    ''' <summary>The main window with a new, empty key list showing the given cryption.</summary>
+    Function NewList(ByVal cryption As String) As frmMain
+        Dim form As frmMain = Main
+        ' What an earlier test left unsaved is dropped without the question.
+        form.mnuSave.Enabled = False
+        form.mnuCreate.PerformClick()
+        form.ToolComboCrypt.SelectedItem = cryption
+        Return form
+    End Function
+
+    ''' <summary>Adds an entry of the shown cryption at the end of the grid, as the program does.</summary>
+    Sub AddEntry(ByVal key As String, ByVal name As String)
+        Dim rangeIndex As Integer
+        Dim entry As New KeyString With {.Cryption = ReadKeys.currentCryption, .KeyLength = key.Length \ 2,
+            .CA = ReadKeys.FindCA(ReadKeys.currentCryption), .ID = "00", .ProviderIdent = "000000",
+            .Type = If(key.Length = 16, "00", "01"), .Index = "00", .Key = key, .Frequency = "11785", .ProviderName = name}
+        CType(myKeyViewer, newDataGridView).AddInsertKeyStringAndRange(True, rangeIndex, entry)
+    End Sub
+
+    ''' <summary>A path for a file in the tests' own temporary folder, with no file there.</summary>
+    Function TempPath(ByVal name As String) As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "AlbeZo.Tests")
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Delete(IO.Path.Combine(folder, name))
+        Return IO.Path.Combine(folder, name)
+    End Function
+
     Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
         For Each form As Form In Application.OpenForms
             If form.Modal AndAlso form.Visible Then
@@ -90,7 +117,11 @@ Friend Module Ui
                     unexpected.Add(form.GetType.Name & ": " & form.Text)
                     form.DialogResult = DialogResult.Cancel
                 Else
-                    Answer(form, answers.Dequeue())
+                    Try
+                        Answer(form, answers.Dequeue())
+                    Catch ex As Exception
+                        unexpected.Add(ex.ToString)
+                    End Try
                 End If
                 Return
             End If
