@@ -511,4 +511,120 @@ Partial Public Class frmMain
         End Using
     End Sub
 
+    Private Sub mnuSelectAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSelectAll.Click, ContextMenuSelectAll.Click
+        If KeyViewer.IsCurrentCellInEditMode Then
+            KeyViewer.myControl.SelectAll()
+        Else
+            KeyViewer.SelectAll()
+        End If
+    End Sub
+
+    Private Sub mnuCut_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCut.Click, ContextMenuCut.Click, ToolButtonCut.Click
+        KeyViewer.Copy()
+        KeyViewer.Delete(True)
+    End Sub
+
+    Private Sub mnuCopy_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCopy.Click, ContextMenuCopy.Click, ToolButtonCopy.Click
+        KeyViewer.Copy()
+    End Sub
+
+    Private Sub mnuPaste_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPaste.Click, ContextMenuPaste.Click, ToolButtonPaste.Click
+        Dim myError As Byte
+        If KeyViewer.IsCurrentCellInEditMode Then
+            KeyViewer.PasteInControl(Clipboard.GetText, myError)
+            If myError = 1 Then MyMsgBox.Show(My.Resources.PasteNotAllowed, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            PasteRangesText(Clipboard.GetText)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Pastes the entries of a text in the layout Copy writes, and tells why when it cannot.
+    ''' </summary>
+    Private Sub PasteRangesText(ByVal text As String)
+        Dim myError As Byte
+        Dim cryption As String = Nothing
+        KeyViewer.PasteRanges(text, myError, cryption)
+        Select Case myError
+            Case 1
+                MyMsgBox.Show(My.Resources.PasteNotReadable, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Case 2
+                MyMsgBox.Show(String.Format(My.Resources.PasteOtherCryption, cryption), My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Select
+    End Sub
+
+    Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDelete.Click, ContextMenuDelete.Click, ToolButtonDelete.Click
+        KeyViewer.Delete(False)
+    End Sub
+
+    Private Sub mnuInsertRows_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuInsertRows.Click, ContextMenuInsertRow.Click, ToolButtonInsertRows.Click
+        NewEntry(False)
+    End Sub
+
+    Private Sub mnuAddRows_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAddRows.Click, ContextMenuAddRow.Click, ToolButtonAddRows.Click
+        NewEntry(True)
+    End Sub
+
+    ''' <summary>
+    ''' A new entry of the shown cryption, with its first key type, a zero key and an empty name:
+    ''' added at the end, or inserted before the current entry.
+    ''' </summary>
+    Private Sub NewEntry(ByVal add As Boolean)
+        Dim rangeIndex As Integer
+        Dim type As String = ReadKeys.FindKeyTypes(currentCryption)(0)
+        Dim entry As New KeyString With {.Cryption = currentCryption, .KeyLength = ReadKeys.FindLength(type), _
+            .CA = ReadKeys.FindCA(currentCryption), .ID = "00", .ProviderIdent = "000000", .Type = type, .Index = "00", _
+            .Key = New String("0"c, ReadKeys.FindLength(type) * 2), .ProviderName = ""}
+        If currentCryption = My.Resources.BISS Then entry.Frequency = "00000"
+        KeyViewer.AddInsertKeyStringAndRange(add OrElse ReadFile.ranges.Count = 0, rangeIndex, entry)
+    End Sub
+
+    Private Sub mnuCutKeys_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCutKeys.Click, ContextMenuCutKey.Click, ToolButtonCutKey.Click
+        KeyViewer.CopyKeys()
+        ' A key of zeros, pasted through the grid, reaches the entry's KeyString too.
+        KeyViewer.PasteKey(New String("0"c, KeyViewer.CurrentRange.KeyString.KeyLength * 2), 0)
+    End Sub
+
+    Private Sub mnuCopyKeys_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCopyKeys.Click, ContextMenuCopyKey.Click, ToolButtonCopyKey.Click
+        KeyViewer.CopyKeys()
+    End Sub
+
+    Private Sub mnuPasteKeys_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPasteKeys.Click, ContextMenuPasteKey.Click, ToolButtonPasteKey.Click
+        Dim myError As Byte
+        KeyViewer.PasteKey(Clipboard.GetText, myError)
+        Select Case myError
+            Case 1
+                MyMsgBox.Show(My.Resources.PasteNotKey, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Case 3
+                MyMsgBox.Show(My.Resources.PasteKeyLength, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Select
+    End Sub
+
+    Private Sub mnuDeleteKeys_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDeleteKeys.Click, ContextMenuDeleteKey.Click, ToolButtonDeleteKey.Click
+        KeyViewer.DeleteKeys()
+    End Sub
+
+    ''' <summary>Puts the degree sign at the caret of the Name editor, opened on the current entry.</summary>
+    Private Sub mnuAddSymbol_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAddSymbol.Click, ContextMenuAddSymbol.Click
+        If Not KeyViewer.IsCurrentCellInEditMode Then
+            KeyViewer.CurrentCell = KeyViewer.CurrentRange.CellName
+            KeyViewer.BeginEdit(False)
+        End If
+        KeyViewer.myControl.SelectedText = ChrW(176)
+    End Sub
+
+    Private Sub mnuFixSort_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFixSort.Click, ContextMenuFixSort.Click
+        KeyViewer.FixSort()
+    End Sub
+
+    Private Sub mnuCancelSort_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCancelSort.Click, ContextMenuCancelSort.Click
+        KeyViewer.CancelSort()
+        ChangeMenu()
+    End Sub
+
+    Private Sub MainMenu_PreviewKeyDown(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs) Handles MainMenu.PreviewKeyDown
+        ' Ctrl+Tab from the main menu brings the focus back to the grid.
+        If e.Control AndAlso Not e.Shift AndAlso e.KeyCode = Keys.Tab Then KeyViewer.Focus()
+    End Sub
+
 End Class

@@ -1738,8 +1738,8 @@ Public Class newDataGridView : Inherits DataGridView
 
         AddHandler SelectionChanged, AddressOf newDataGridView_SelectionChanged
 
-        'setting the current cell
-        SetCurrentCellAddressCore(CurrentCellAddress.X, CurrentCellAddress.Y, True, False, False)
+        'setting the current cell (Mono leaves CurrentCellAddress where it was when rows above it go)
+        SetCurrentCellAddressCore(CurrentCellAddress.X, If(CurrentRow Is Nothing, -1, CurrentRow.Index), True, False, False)
 
         ' # Calling the event
         OnSelectionChanged(EventArgs.Empty)
@@ -1941,6 +1941,7 @@ Public Class newDataGridView : Inherits DataGridView
                 For Each cell As DataGridViewCell In row.Cells
                     If cell.ColumnIndex >= ColumnKey1.Index AndAlso cell.ColumnIndex <= ColumnKey8.Index Then
                         cell.Value = "00"
+                        ChangeKeyString(cell)
                     End If
                 Next
 

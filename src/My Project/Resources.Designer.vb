@@ -364,6 +364,36 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property PasteNotReadable() As String
+            Get
+                Return ResourceManager.GetString("PasteNotReadable")
+            End Get
+        End Property
+
+        Friend ReadOnly Property PasteOtherCryption() As String
+            Get
+                Return ResourceManager.GetString("PasteOtherCryption")
+            End Get
+        End Property
+
+        Friend ReadOnly Property PasteNotAllowed() As String
+            Get
+                Return ResourceManager.GetString("PasteNotAllowed")
+            End Get
+        End Property
+
+        Friend ReadOnly Property PasteNotKey() As String
+            Get
+                Return ResourceManager.GetString("PasteNotKey")
+            End Get
+        End Property
+
+        Friend ReadOnly Property PasteKeyLength() As String
+            Get
+                Return ResourceManager.GetString("PasteKeyLength")
+            End Get
+        End Property
+
         Friend ReadOnly Property InsertRow() As Global.System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("InsertRow"), Global.System.Drawing.Bitmap)

@@ -31,6 +31,7 @@ Public Class StartTests
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.Main
                    form.Location = New Point(40, 30)
+                   form.mnuSave.Enabled = False
                    form.Close()
                    ' Mono under Xvfb has no window manager to maximise a window: the stored state
                    ' stands for a window closed maximised.

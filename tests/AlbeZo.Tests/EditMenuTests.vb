@@ -1,0 +1,170 @@
+Public Class EditMenuTests
+
+    Private Shared ReadOnly Property Grid() As newDataGridView
+        Get
+            Return myKeyViewer
+        End Get
+    End Property
+
+    Private Shared Function ShownNames() As String()
+        Return ReadFile.ranges.Select(Function(rng) CStr(rng.CellName.Value)).ToArray
+    End Function
+
+    Private Shared ReadOnly insertChosen As New Action(Of Form)(Sub(dialog)
+                                                                    CType(dialog, frmPasteKeyString).radioButInsert.Checked = True
+                                                                    dialog.DialogResult = DialogResult.OK
+                                                                End Sub)
+
+    <Fact>
+    Public Sub SelectAllCopyThenPasteAsInsertDoublesTheList()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Ui.AddEntry("2222334455667788", "Two")
+                   Ui.AddEntry("3322334455667788", "Three")
+                   form.mnuSelectAll.PerformClick()
+                   Assert.Equal(3, Grid.selectedRanges.Count)
+                   Assert.Equal("Selected keys: 3", form.StatusLabelSelected.Text)
+                   form.mnuCopy.PerformClick()
+                   Assert.Equal(Grid.RangesText(ReadFile.ranges), Clipboard.GetText)
+                   form.mnuPaste.PerformClick()
+                   Assert.Equal(6, ReadFile.ranges.Count)
+                   Assert.Equal(6, ReadKeys.keyStrings.Count)
+               End Sub, insertChosen)
+    End Sub
+
+    <Fact>
+    Public Sub PasteThatCannotBeTakenGivesItsMessageAndChangesNothing()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Clipboard.SetText("S 0100 000000 00 00 1122334455667788 Seca;")
+                   form.mnuPaste.PerformClick()
+                   Clipboard.SetText("not an entry")
+                   form.mnuPaste.PerformClick()
+                   Assert.Equal({"Paste keys|" & String.Format(Global.AlbeZo.My.Resources.PasteOtherCryption, "Seca"),
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages)
+                   Assert.Single(ReadFile.ranges)
+                   ' In an open editor, the text must suit the cell.
+                   Grid.CurrentCell = ReadFile.ranges(0).CellFreq
+                   Grid.BeginEdit(True)
+                   Clipboard.SetText("12AB")
+                   form.mnuPaste.PerformClick()
+                   Assert.Equal("Paste keys|" & Global.AlbeZo.My.Resources.PasteNotAllowed, Ui.Messages.Last)
+                   Clipboard.SetText("12345")
+                   form.mnuPaste.PerformClick()
+                   Assert.Equal("12345", Grid.myControl.Text)
+                   Grid.CancelEdit()
+                   Grid.EndEdit()
+               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAsksWhileCutDoesNot()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Ui.AddEntry("2222334455667788", "Two")
+                   ReadFile.ranges(0).Selected = True
+                   form.mnuDelete.PerformClick()
+                   Assert.Equal(2, ReadFile.ranges.Count)
+                   form.mnuDelete.PerformClick()
+                   Assert.Equal({"Two"}, ShownNames)
+                   ReadFile.ranges(0).Selected = True
+                   form.mnuCut.PerformClick()
+                   Assert.Empty(ReadFile.ranges)
+                   Assert.Empty(ReadKeys.keyStrings)
+                   Assert.EndsWith(" Two;", Clipboard.GetText)
+               End Sub, DialogResult.No, DialogResult.Yes)
+    End Sub
+
+    <Fact>
+    Public Sub InsertRowGoesBeforeTheCurrentEntryAndAddRowAtTheEnd()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("Seca")
+                   ' On an empty list, Insert adds.
+                   form.mnuInsertRows.PerformClick()
+                   Ui.AddEntry("1122334455667788", "Last")
+                   Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   form.mnuInsertRows.PerformClick()
+                   form.mnuAddRows.PerformClick()
+                   Assert.Equal({"", "", "Last", ""}, ShownNames)
+                   Dim entry As KeyString = ReadFile.ranges(1).KeyString
+                   Assert.Equal({"Seca", "01", "00", "0000000000000000"}, {entry.Cryption, entry.CA, entry.Type, entry.Key})
+                   Assert.Equal("Key", ReadFile.ranges(1).CellType.Value)
+                   Assert.Equal(entry, ReadKeys.keyStrings(1))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KeysAreCopiedPastedCutAndDeleted()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Ui.AddEntry("2222334455667788", "Two")
+                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   form.mnuCopyKeys.PerformClick()
+                   Assert.Equal("1122334455667788", Clipboard.GetText)
+                   Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   form.mnuPasteKeys.PerformClick()
+                   Assert.Equal("1122334455667788", ReadKeys.keyStrings(1).Key)
+                   Clipboard.SetText("not a key at all")
+                   form.mnuPasteKeys.PerformClick()
+                   Clipboard.SetText("00112233445566778899AABBCCDDEEFF")
+                   form.mnuPasteKeys.PerformClick()
+                   Assert.Equal({"Paste keys|" & Global.AlbeZo.My.Resources.PasteNotKey,
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteKeyLength}, Ui.Messages)
+                   form.mnuCutKeys.PerformClick()
+                   Assert.Equal("1122334455667788", Clipboard.GetText)
+                   Assert.Equal("0000000000000000", ReadKeys.keyStrings(1).Key)
+                   ReadFile.ranges(0).Selected = True
+                   form.mnuDeleteKeys.PerformClick()
+                   ' The zeros are in the entries, not only in the cells.
+                   form.ToolComboCrypt.SelectedItem = "Seca"
+                   form.ToolComboCrypt.SelectedItem = "BISS"
+                   Assert.Equal("00", ReadFile.ranges(0).Item(5).Value)
+                   Assert.Equal("0000000000000000", ReadKeys.keyStrings(0).Key)
+               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.Yes)
+    End Sub
+
+    <Fact>
+    Public Sub AddSymbolPutsTheDegreeSignIntoTheName()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "Astra")
+                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   form.mnuAddSymbol.PerformClick()
+                   Assert.True(Grid.IsCurrentCellInEditMode)
+                   Assert.Same(ReadFile.ranges(0).CellName, Grid.CurrentCell)
+                   Assert.Contains("°", Grid.myControl.Text)
+                   Grid.EndEdit()
+                   Assert.Contains("°", ReadFile.ranges(0).CellName.Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SortByNameReversesThenCancelRestoresAndFixRenumbers()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "Beta")
+                   Ui.AddEntry("2222334455667788", "Alpha")
+                   Ui.AddEntry("3322334455667788", "Gamma")
+                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Dim rowNames As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(row) CStr(Grid(Grid.ColumnName.Index, row).Value)).ToArray
+                   Grid.Sorting(Grid.ColumnName.Index)
+                   Assert.Equal({"Alpha", "Beta", "Gamma"}, rowNames())
+                   Assert.True(form.mnuCancelSort.Enabled)
+                   Grid.Sorting(Grid.ColumnName.Index)
+                   Assert.Equal({"Gamma", "Beta", "Alpha"}, rowNames())
+                   form.mnuCancelSort.PerformClick()
+                   Assert.Equal({"Beta", "Alpha", "Gamma"}, rowNames())
+                   Assert.False(form.mnuFixSort.Enabled)
+                   Grid.Sorting(Grid.ColumnName.Index)
+                   form.mnuFixSort.PerformClick()
+                   Assert.Equal({"1", "2", "3"}, Enumerable.Range(0, 3).Select(Function(row) CStr(Grid(0, row).Value)))
+                   Assert.Equal({"Alpha", "Beta", "Gamma"}, ReadKeys.keyStrings.Select(Function(entry) entry.ProviderName))
+                   Assert.Equal({"Alpha", "Beta", "Gamma"}, ShownNames)
+               End Sub)
+    End Sub
+
+End Class
