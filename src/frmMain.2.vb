@@ -50,7 +50,9 @@ Partial Public Class frmMain
         For Each cryption As String In cryptions
             If cryption <> Unknown Then ToolComboCrypt.Items.Add(cryption)
         Next
-        ' Each registry option defaults to True when no value has been stored yet.
+        ' Each registry option defaults to True when no value has been stored yet. GetValue gives
+        ' its default only when the key is there, so the key is made on the first start.
+        Registry.CurrentUser.CreateSubKey("SOFTWARE\" & Application.ProductName).Close()
         If CBool(Registry.GetValue(registryPath, "SaveLastCryption", True)) = True Then
             ToolComboCrypt.SelectedItem = Registry.GetValue(registryPath, "Cryption", ToolComboCrypt.Items(0))
         Else
@@ -625,6 +627,79 @@ Partial Public Class frmMain
     Private Sub MainMenu_PreviewKeyDown(ByVal sender As Object, ByVal e As PreviewKeyDownEventArgs) Handles MainMenu.PreviewKeyDown
         ' Ctrl+Tab from the main menu brings the focus back to the grid.
         If e.Control AndAlso Not e.Shift AndAlso e.KeyCode = Keys.Tab Then KeyViewer.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Pastes the entries of a text file in the layout Copy writes. While ReadFile.myStream is
+    ''' set, a list that is not empty is offered "replace all" first.
+    ''' </summary>
+    Private Sub mnuLoadKeysFromFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuLoadKeysFromFile.Click
+        Dim openFile As New OpenFileDialog With {.Filter = My.Resources.TextFileFilter}
+        KeyViewer.EndEdit()
+        If openFile.ShowDialog() = DialogResult.OK Then
+            myStream = openFile.OpenFile()
+            Try
+                PasteRangesText(New IO.StreamReader(myStream).ReadToEnd)
+            Finally
+                myStream.Close()
+                myStream = Nothing
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Puts the shown cryption's entries into the soft's key file, in place of the entries of that
+    ''' cryption there (a line starting with its symbol, and the indented key rows after it). The
+    ''' other lines stay as they are, and a file that is not there yet is made.
+    ''' </summary>
+    Private Sub mnuInsertInSoft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuInsertInSoft.Click
+        Dim openFile As New OpenFileDialog With {.Filter = My.Resources.TextFileFilter, .CheckFileExists = False}
+        Dim symbol As String = ReadKeys.FindCryptSymbol(currentCryption) & " "
+        Dim lines As New List(Of String)
+        Dim inEntry, inserted As Boolean
+        KeyViewer.EndEdit()
+        If openFile.ShowDialog() = DialogResult.OK Then
+            If IO.File.Exists(openFile.FileName) Then
+                For Each line As String In IO.File.ReadAllLines(openFile.FileName)
+                    If line.StartsWith(symbol) Then
+                        inEntry = True
+                        If Not inserted Then lines.Add(KeyViewer.RangesText(ReadFile.ranges))
+                        inserted = True
+                    ElseIf Not (inEntry AndAlso line.StartsWith(Space(20))) Then
+                        inEntry = False
+                        lines.Add(line)
+                    End If
+                Next
+            End If
+            If Not inserted Then lines.Add(KeyViewer.RangesText(ReadFile.ranges))
+            IO.File.WriteAllText(openFile.FileName, Join(lines.ToArray, vbCrLf) & vbCrLf)
+        End If
+    End Sub
+
+    Private Sub mnuLoadToReceiverIQ_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuLoadToReceiverIQ.Click
+        LoadToReceiver("IQ")
+    End Sub
+
+    Private Sub mnuLoadToReceiverMX_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuLoadToReceiverMX.Click
+        LoadToReceiver("MX")
+    End Sub
+
+    ''' <summary>
+    ''' Sends the shown cryption's entries, in the layout Copy writes, to the receiver on the serial
+    ''' port that the registry value "Port" names.
+    ''' </summary>
+    Private Sub LoadToReceiver(ByVal receiver As String)
+        Dim portName As String = Registry.GetValue(registryPath, "Port", "COM1")
+        KeyViewer.EndEdit()
+        Try
+            Using port As New IO.Ports.SerialPort(portName)
+                port.Open()
+                port.Write(KeyViewer.RangesText(ReadFile.ranges))
+            End Using
+            MyMsgBox.Show(String.Format(My.Resources.KeysLoaded, receiver), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            MyMsgBox.Show(String.Format(My.Resources.PortNotOpened, portName) & vbCrLf & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
 End Class

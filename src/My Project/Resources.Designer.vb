@@ -394,6 +394,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property KeysLoaded() As String
+            Get
+                Return ResourceManager.GetString("KeysLoaded")
+            End Get
+        End Property
+
+        Friend ReadOnly Property PortNotOpened() As String
+            Get
+                Return ResourceManager.GetString("PortNotOpened")
+            End Get
+        End Property
+
         Friend ReadOnly Property InsertRow() As Global.System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("InsertRow"), Global.System.Drawing.Bitmap)
