@@ -702,4 +702,27 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Keeps each option in the registry value named as its item without "mnu"; Auto fit fits the
+    ''' window at once when it is turned on.
+    ''' </summary>
+    Private Sub mnuOption_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAutoFit.Click, mnuMinimizeToTray.Click, mnuSaveLastCryption.Click
+        Dim item As ToolStripMenuItem = sender
+        Registry.SetValue(registryPath, Mid(item.Name, 4), item.Checked)
+        If item Is mnuAutoFit AndAlso item.Checked Then FormSizeCorrection()
+    End Sub
+
+    Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAbout.Click
+        MyMsgBox.Show(Application.ProductName & " " & Application.ProductVersion, mnuAbout.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    Private Sub trayMenuMinimize_Click(ByVal sender As Object, ByVal e As EventArgs) Handles trayMenuMinimize.Click
+        If WindowState = FormWindowState.Minimized Then
+            WindowState = FormWindowState.Normal
+            Activate()
+        Else
+            WindowState = FormWindowState.Minimized
+        End If
+    End Sub
+
 End Class

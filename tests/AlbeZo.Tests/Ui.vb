@@ -77,7 +77,11 @@ Friend Module Ui
     ReadOnly Property Main() As frmMain
         Get
             Dim form As frmMain = Global.AlbeZo.My.MyProject.Forms.frmMain
-            If Not form.Visible Then form.Show()
+            If Not form.Visible Then
+                form.Show()
+                ' Xvfb has no window manager to activate a new window: its activation stands in.
+                GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {EventArgs.Empty})
+            End If
             Application.DoEvents()
             Return form
         End Get

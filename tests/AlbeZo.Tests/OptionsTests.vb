@@ -1,0 +1,65 @@
+Public Class OptionsTests
+
+    ''' <summary>Closes the main window with nothing unsaved and starts it again.</summary>
+    Private Shared Function Restart(ByVal form As frmMain) As frmMain
+        form.mnuSave.Enabled = False
+        form.Close()
+        Assert.True(form.IsDisposed)
+        Return Ui.Main
+    End Function
+
+    <Fact>
+    Public Sub OptionsAreKeptAcrossStarts()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.Main
+                   If Not form.mnuSaveLastCryption.Checked Then form.mnuSaveLastCryption.PerformClick()
+                   form.mnuSaveLastCryption.PerformClick()
+                   Assert.False(form.mnuSaveLastCryption.Checked, "unchecked by a click")
+                   form.ToolComboCrypt.SelectedItem = "Nagra"
+                   form = Restart(form)
+                   Assert.Equal("Seca", form.ToolComboCrypt.Text)
+                   Assert.False(form.mnuSaveLastCryption.Checked, "unchecked after restart")
+                   form.mnuSaveLastCryption.PerformClick()
+                   form.ToolComboCrypt.SelectedItem = "Nagra"
+                   If form.mnuMinimizeToTray.Checked Then form.mnuMinimizeToTray.PerformClick()
+                   form = Restart(form)
+                   Assert.Equal("Nagra", form.ToolComboCrypt.Text)
+                   Assert.True(form.mnuSaveLastCryption.Checked)
+                   Assert.False(form.mnuMinimizeToTray.Checked)
+                   form.mnuMinimizeToTray.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AutoFitFitsTheWindowToTheColumnsWhenTurnedOn()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.Main
+                   If form.mnuAutoFit.Checked Then form.mnuAutoFit.PerformClick()
+                   form.Width = 900
+                   form.mnuAutoFit.PerformClick()
+                   Assert.True(form.mnuAutoFit.Checked)
+                   Dim grid As newDataGridView = myKeyViewer
+                   Assert.Equal(grid.Columns.Cast(Of DataGridViewColumn).Where(Function(column) column.Visible).Sum(Function(column) column.MinimumWidth), form.ClientSize.Width)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutNamesTheProgramAndItsVersion()
+        Ui.Run(Sub() Ui.Main.mnuAbout.PerformClick(), DialogResult.OK)
+        Assert.Equal("About|AlbeZo " & GetType(frmMain).Assembly.GetName.Version.ToString(3), Ui.Messages.Single)
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenuExitAsksAboutUnsavedChanges()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Dim trayMenu As ContextMenuStrip = CType(GetType(frmMain).GetProperty("myNotifyIcon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip
+                   Assert.Equal("Minimize", trayMenu.Items("trayMenuMinimize").Text)
+                   trayMenu.Items(1).PerformClick()
+                   Assert.False(form.IsDisposed)
+                   Assert.Equal("AlbeZo|" & Global.AlbeZo.My.Resources.SaveChanges, Ui.Messages.Single)
+               End Sub, DialogResult.Cancel)
+    End Sub
+
+End Class
