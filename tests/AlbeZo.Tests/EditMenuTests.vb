@@ -167,4 +167,19 @@ Public Class EditMenuTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EditItemsAndTheirTwinsAreEnabledOnlyWhenTheyCanAct()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   Assert.Equal({False, False, True, False}, {form.mnuCopy.Enabled, form.mnuCopyKeys.Enabled, form.mnuAddRows.Enabled, form.mnuFixSort.Enabled})
+                   Ui.AddEntry("1122334455667788", "One")
+                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Assert.Equal({True, True, True, True}, {form.mnuCopy.Enabled, form.ContextMenuCopy.Enabled, form.ToolButtonCopy.Enabled, form.ToolButtonCopyKey.Enabled})
+                   Grid.BeginEdit(True)
+                   Assert.Equal({True, False, False}, {form.mnuCopy.Enabled, form.mnuCopyKeys.Enabled, form.mnuAddSymbol.Enabled})
+                   Grid.CancelEdit()
+                   Grid.EndEdit()
+               End Sub)
+    End Sub
+
 End Class
