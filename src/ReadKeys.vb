@@ -28,55 +28,48 @@ Public Module ReadKeys
         cryptionTable(0, 0), cryptionTable(1, 0), cryptionTable(2, 0), cryptionTable(3, 0), _
         cryptionTable(4, 0), cryptionTable(5, 0), cryptionTable(6, 0), Unknown}
 
-    ''' <summary>Looks column findColumn of the cryption table up by column byColumn.</summary>
-    Private Function FindInCryptions(ByVal value As String, ByVal byColumn As Integer, ByVal findColumn As Integer) As String
-        For row As Integer = 0 To cryptionTable.GetUpperBound(0)
-            If String.Equals(cryptionTable(row, byColumn), value, StringComparison.OrdinalIgnoreCase) Then Return cryptionTable(row, findColumn)
-        Next
-        Return Nothing
-    End Function
-
-    Private Function FindInTypes(ByVal value As String, ByVal byColumn As Integer, ByVal findColumn As Integer) As String
-        For row As Integer = 0 To typeTable.GetUpperBound(0)
-            If String.Equals(typeTable(row, byColumn), value, StringComparison.OrdinalIgnoreCase) Then Return typeTable(row, findColumn)
+    ''' <summary>Looks column findColumn of a table up by the value in column byColumn.</summary>
+    Private Function FindIn(ByVal table(,) As String, ByVal value As String, ByVal byColumn As Integer, ByVal findColumn As Integer) As String
+        For row As Integer = 0 To table.GetUpperBound(0)
+            If String.Equals(table(row, byColumn), value, StringComparison.OrdinalIgnoreCase) Then Return table(row, findColumn)
         Next
         Return Nothing
     End Function
 
     Public Function FindCryption(ByVal CA As String) As String
-        Return If(FindInCryptions(CA, 1, 0), Unknown)
+        Return If(FindIn(cryptionTable, CA, 1, 0), Unknown)
     End Function
 
     Public Function FindCryptionWithChar(ByVal symbol As String) As String
-        Return If(FindInCryptions(symbol, 2, 0), Unknown)
+        Return If(FindIn(cryptionTable, symbol, 2, 0), Unknown)
     End Function
 
     Public Function FindCryptSymbol(ByVal cryption As String) As String
-        Return FindInCryptions(cryption, 0, 2)
+        Return FindIn(cryptionTable, cryption, 0, 2)
     End Function
 
     ''' <summary>The CA byte of a cryption.</summary>
     Public Function FindCA(ByVal cryption As String) As String
-        Return FindInCryptions(cryption, 0, 1)
+        Return FindIn(cryptionTable, cryption, 0, 1)
     End Function
 
     ''' <summary>The key type idents of a cryption, the first being its usual one.</summary>
     Public Function FindKeyTypes(ByVal cryption As String) As String()
-        Return Split(FindInCryptions(cryption, 0, 3))
+        Return Split(FindIn(cryptionTable, cryption, 0, 3))
     End Function
 
     ''' <summary>The text shown in the read-only Type column.</summary>
     Public Function FindType(ByVal type As String) As String
-        Return If(FindInTypes(type, 0, 1), type)
+        Return If(FindIn(typeTable, type, 0, 1), type)
     End Function
 
     Public Function FindKeyIdent(ByVal typeName As String) As String
-        Return If(FindInTypes(typeName, 1, 0), typeName)
+        Return If(FindIn(typeTable, typeName, 1, 0), typeName)
     End Function
 
     ''' <summary>The key length in bytes of a type ident, 0 when the type is unknown.</summary>
     Public Function FindLength(ByVal type As String) As Integer
-        Return CInt(Val(FindInTypes(type, 0, 2)))
+        Return CInt(Val(FindIn(typeTable, type, 0, 2)))
     End Function
 
     Public Function possibleKey(ByVal cryption As String, ByVal type As Byte) As Boolean

@@ -534,7 +534,7 @@ Partial Public Class frmMain
         Dim myError As Byte
         If KeyViewer.IsCurrentCellInEditMode Then
             KeyViewer.PasteInControl(Clipboard.GetText, myError)
-            If myError = 1 Then MyMsgBox.Show(My.Resources.PasteNotAllowed, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If myError = 1 Then PasteMessage(My.Resources.PasteNotAllowed)
         Else
             PasteRangesText(Clipboard.GetText)
         End If
@@ -549,10 +549,14 @@ Partial Public Class frmMain
         KeyViewer.PasteRanges(text, myError, cryption)
         Select Case myError
             Case 1
-                MyMsgBox.Show(My.Resources.PasteNotReadable, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PasteMessage(My.Resources.PasteNotReadable)
             Case 2
-                MyMsgBox.Show(String.Format(My.Resources.PasteOtherCryption, cryption), My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PasteMessage(String.Format(My.Resources.PasteOtherCryption, cryption))
         End Select
+    End Sub
+
+    Private Sub PasteMessage(ByVal text As String)
+        MyMsgBox.Show(text, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End Sub
 
     Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDelete.Click, ContextMenuDelete.Click, ToolButtonDelete.Click
@@ -596,9 +600,9 @@ Partial Public Class frmMain
         KeyViewer.PasteKey(Clipboard.GetText, myError)
         Select Case myError
             Case 1
-                MyMsgBox.Show(My.Resources.PasteNotKey, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PasteMessage(My.Resources.PasteNotKey)
             Case 3
-                MyMsgBox.Show(My.Resources.PasteKeyLength, My.Resources.PasteCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PasteMessage(My.Resources.PasteKeyLength)
         End Select
     End Sub
 
