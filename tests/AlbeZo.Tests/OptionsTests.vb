@@ -62,4 +62,38 @@ Public Class OptionsTests
                End Sub, DialogResult.Cancel)
     End Sub
 
+    ''' <summary>Pumps the window's messages until it is in the state, for five seconds at most.</summary>
+    Private Shared Sub AwaitState(ByVal form As Form, ByVal state As FormWindowState)
+        Dim until As Date = Now.AddSeconds(5)
+        While form.WindowState <> state AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub TrayMenuMinimisesAndRestoresTheWindow()
+        ' Minimising takes a window manager; Xvfb has none of its own.
+        Dim windowManager As Process = Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            Threading.Thread.Sleep(1500)
+            Ui.Run(Sub()
+                       Dim form As frmMain = Ui.Main
+                       ' Mono makes the window anew when it leaves the taskbar, and the new one is restored.
+                       If form.mnuMinimizeToTray.Checked Then form.mnuMinimizeToTray.PerformClick()
+                       Dim trayMinimize As ToolStripItem = CType(GetType(frmMain).GetProperty("myNotifyIcon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip.Items("trayMenuMinimize")
+                       trayMinimize.PerformClick()
+                       AwaitState(form, FormWindowState.Minimized)
+                       Assert.Equal(FormWindowState.Minimized, form.WindowState)
+                       Assert.Equal("Restore", trayMinimize.Text)
+                       trayMinimize.PerformClick()
+                       AwaitState(form, FormWindowState.Normal)
+                       Assert.Equal(FormWindowState.Normal, form.WindowState)
+                       form.mnuMinimizeToTray.PerformClick()
+                   End Sub)
+        Finally
+            windowManager.Kill()
+        End Try
+    End Sub
+
 End Class
