@@ -725,6 +725,9 @@ Partial Public Class frmMain
             WindowState = FormWindowState.Normal
             Activate()
         Else
+            ' The window leaves the taskbar before it is minimised: Mono makes a window anew when it
+            ' leaves the taskbar, and the new one comes back restored.
+            If mnuMinimizeToTray.Checked Then ShowInTaskbar = False
             WindowState = FormWindowState.Minimized
         End If
     End Sub

@@ -79,17 +79,18 @@ Public Class OptionsTests
             Threading.Thread.Sleep(1500)
             Ui.Run(Sub()
                        Dim form As frmMain = Ui.Main
-                       ' Mono makes the window anew when it leaves the taskbar, and the new one is restored.
-                       If form.mnuMinimizeToTray.Checked Then form.mnuMinimizeToTray.PerformClick()
+                       If Not form.mnuMinimizeToTray.Checked Then form.mnuMinimizeToTray.PerformClick()
                        Dim trayMinimize As ToolStripItem = CType(GetType(frmMain).GetProperty("myNotifyIcon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip.Items("trayMenuMinimize")
                        trayMinimize.PerformClick()
                        AwaitState(form, FormWindowState.Minimized)
                        Assert.Equal(FormWindowState.Minimized, form.WindowState)
                        Assert.Equal("Restore", trayMinimize.Text)
+                       Assert.False(form.ShowInTaskbar)
                        trayMinimize.PerformClick()
                        AwaitState(form, FormWindowState.Normal)
                        Assert.Equal(FormWindowState.Normal, form.WindowState)
-                       form.mnuMinimizeToTray.PerformClick()
+                       Assert.Equal("Minimize", trayMinimize.Text)
+                       Assert.True(form.ShowInTaskbar)
                    End Sub)
         Finally
             windowManager.Kill()
