@@ -578,9 +578,10 @@ Partial Public Class frmMain
     Private Sub NewEntry(ByVal add As Boolean)
         Dim rangeIndex As Integer
         Dim type As String = ReadKeys.FindKeyTypes(currentCryption)(0)
-        Dim entry As New KeyString With {.Cryption = currentCryption, .KeyLength = ReadKeys.FindLength(type), _
+        Dim keyLength As Integer = ReadKeys.FindLength(type)
+        Dim entry As New KeyString With {.Cryption = currentCryption, .KeyLength = keyLength, _
             .CA = ReadKeys.FindCA(currentCryption), .ID = "00", .ProviderIdent = "000000", .Type = type, .Index = "00", _
-            .Key = New String("0"c, ReadKeys.FindLength(type) * 2), .ProviderName = ""}
+            .Key = New String("0"c, keyLength * 2), .ProviderName = ""}
         If currentCryption = My.Resources.BISS Then entry.Frequency = "00000"
         KeyViewer.AddInsertKeyStringAndRange(add OrElse ReadFile.ranges.Count = 0, rangeIndex, entry)
     End Sub
