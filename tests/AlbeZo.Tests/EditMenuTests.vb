@@ -1,11 +1,5 @@
 Public Class EditMenuTests
 
-    Private Shared ReadOnly Property Grid() As newDataGridView
-        Get
-            Return myKeyViewer
-        End Get
-    End Property
-
     Private Shared Function ShownNames() As String()
         Return ReadFile.ranges.Select(Function(rng) CStr(rng.CellName.Value)).ToArray
     End Function
@@ -23,10 +17,10 @@ Public Class EditMenuTests
                    Ui.AddEntry("2222334455667788", "Two")
                    Ui.AddEntry("3322334455667788", "Three")
                    form.mnuSelectAll.PerformClick()
-                   Assert.Equal(3, Grid.selectedRanges.Count)
+                   Assert.Equal(3, Ui.Grid.selectedRanges.Count)
                    Assert.Equal("Selected keys: 3", form.StatusLabelSelected.Text)
                    form.mnuCopy.PerformClick()
-                   Assert.Equal(Grid.RangesText(ReadFile.ranges), Clipboard.GetText)
+                   Assert.Equal(Ui.Grid.RangesText(ReadFile.ranges), Clipboard.GetText)
                    form.mnuPaste.PerformClick()
                    Assert.Equal(6, ReadFile.ranges.Count)
                    Assert.Equal(6, ReadKeys.keyStrings.Count)
@@ -53,16 +47,16 @@ Public Class EditMenuTests
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages.Take(4))
                    Assert.Single(ReadFile.ranges)
                    ' In an open editor, the text must suit the cell.
-                   Grid.CurrentCell = ReadFile.ranges(0).CellFreq
-                   Grid.BeginEdit(True)
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellFreq
+                   Ui.Grid.BeginEdit(True)
                    Clipboard.SetText("12AB")
                    form.mnuPaste.PerformClick()
                    Assert.Equal("Paste keys|" & Global.AlbeZo.My.Resources.PasteNotAllowed, Ui.Messages.Last)
                    Clipboard.SetText("12345")
                    form.mnuPaste.PerformClick()
-                   Assert.Equal("12345", Grid.myControl.Text)
-                   Grid.CancelEdit()
-                   Grid.EndEdit()
+                   Assert.Equal("12345", Ui.Grid.myControl.Text)
+                   Ui.Grid.CancelEdit()
+                   Ui.Grid.EndEdit()
                End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
     End Sub
 
@@ -92,7 +86,7 @@ Public Class EditMenuTests
                    ' On an empty list, Insert adds.
                    form.mnuInsertRows.PerformClick()
                    Ui.AddEntry("1122334455667788", "Last")
-                   Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(1).CellID
                    form.mnuInsertRows.PerformClick()
                    form.mnuAddRows.PerformClick()
                    Assert.Equal({"", "", "Last", ""}, ShownNames)
@@ -109,10 +103,10 @@ Public Class EditMenuTests
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
                    Ui.AddEntry("2222334455667788", "Two")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
                    form.mnuCopyKeys.PerformClick()
                    Assert.Equal("1122334455667788", Clipboard.GetText)
-                   Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(1).CellID
                    form.mnuPasteKeys.PerformClick()
                    Assert.Equal("1122334455667788", ReadKeys.keyStrings(1).Key)
                    Clipboard.SetText("not a key at all")
@@ -139,12 +133,12 @@ Public Class EditMenuTests
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "Astra")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
                    form.mnuAddSymbol.PerformClick()
-                   Assert.True(Grid.IsCurrentCellInEditMode)
-                   Assert.Same(ReadFile.ranges(0).CellName, Grid.CurrentCell)
-                   Assert.Contains("°", Grid.myControl.Text)
-                   Grid.EndEdit()
+                   Assert.True(Ui.Grid.IsCurrentCellInEditMode)
+                   Assert.Same(ReadFile.ranges(0).CellName, Ui.Grid.CurrentCell)
+                   Assert.Contains("°", Ui.Grid.myControl.Text)
+                   Ui.Grid.EndEdit()
                    Assert.Contains("°", ReadFile.ranges(0).CellName.Value)
                End Sub)
     End Sub
@@ -156,19 +150,19 @@ Public Class EditMenuTests
                    Ui.AddEntry("1122334455667788", "Beta")
                    Ui.AddEntry("2222334455667788", "Alpha")
                    Ui.AddEntry("3322334455667788", "Gamma")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellID
-                   Dim rowNames As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(row) CStr(Grid(Grid.ColumnName.Index, row).Value)).ToArray
-                   Grid.Sorting(Grid.ColumnName.Index)
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Dim rowNames As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(row) CStr(Ui.Grid(Ui.Grid.ColumnName.Index, row).Value)).ToArray
+                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
                    Assert.Equal({"Alpha", "Beta", "Gamma"}, rowNames())
                    Assert.True(form.mnuCancelSort.Enabled)
-                   Grid.Sorting(Grid.ColumnName.Index)
+                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
                    Assert.Equal({"Gamma", "Beta", "Alpha"}, rowNames())
                    form.mnuCancelSort.PerformClick()
                    Assert.Equal({"Beta", "Alpha", "Gamma"}, rowNames())
                    Assert.False(form.mnuFixSort.Enabled)
-                   Grid.Sorting(Grid.ColumnName.Index)
+                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
                    form.mnuFixSort.PerformClick()
-                   Assert.Equal({"1", "2", "3"}, Enumerable.Range(0, 3).Select(Function(row) CStr(Grid(0, row).Value)))
+                   Assert.Equal({"1", "2", "3"}, Enumerable.Range(0, 3).Select(Function(row) CStr(Ui.Grid(0, row).Value)))
                    Assert.Equal({"Alpha", "Beta", "Gamma"}, ReadKeys.keyStrings.Select(Function(entry) entry.ProviderName))
                    Assert.Equal({"Alpha", "Beta", "Gamma"}, ShownNames)
                End Sub)
@@ -180,12 +174,12 @@ Public Class EditMenuTests
                    Dim form As frmMain = Ui.NewList("BISS")
                    Assert.Equal({False, False, True, False}, {form.mnuCopy.Enabled, form.mnuCopyKeys.Enabled, form.mnuAddRows.Enabled, form.mnuFixSort.Enabled})
                    Ui.AddEntry("1122334455667788", "One")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
                    Assert.Equal({True, True, True, True}, {form.mnuCopy.Enabled, form.ContextMenuCopy.Enabled, form.ToolButtonCopy.Enabled, form.ToolButtonCopyKey.Enabled})
-                   Grid.BeginEdit(True)
+                   Ui.Grid.BeginEdit(True)
                    Assert.Equal({True, False, False}, {form.mnuCopy.Enabled, form.mnuCopyKeys.Enabled, form.mnuAddSymbol.Enabled})
-                   Grid.CancelEdit()
-                   Grid.EndEdit()
+                   Ui.Grid.CancelEdit()
+                   Ui.Grid.EndEdit()
                End Sub)
     End Sub
 

@@ -2,15 +2,9 @@ Imports System.Reflection
 
 Public Class GridTests
 
-    Private Shared ReadOnly Property Grid() As newDataGridView
-        Get
-            Return myKeyViewer
-        End Get
-    End Property
-
     ''' <summary>A key as the grid takes it from the keyboard.</summary>
     Private Shared Function Press(ByVal key As Keys) As Boolean
-        Return GetType(newDataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New KeyEventArgs(key)})
+        Return GetType(newDataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ui.Grid, {New KeyEventArgs(key)})
     End Function
 
     <Fact>
@@ -18,17 +12,17 @@ Public Class GridTests
         Ui.Run(Sub()
                    Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellProvider
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellProvider
                    Press(Keys.F2)
                    Dim dialogKey As MethodInfo = GetType(newDataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance)
-                   Assert.True(dialogKey.Invoke(Grid, {Keys.G}), "G is no hex digit: the grid swallows it")
-                   Assert.False(dialogKey.Invoke(Grid, {Keys.A}))
-                   Grid.myControl.Text = "A1"
+                   Assert.True(dialogKey.Invoke(Ui.Grid, {Keys.G}), "G is no hex digit: the grid swallows it")
+                   Assert.False(dialogKey.Invoke(Ui.Grid, {Keys.A}))
+                   Ui.Grid.myControl.Text = "A1"
                    Press(Keys.Return)
                    Assert.Equal("0000A1", ReadFile.ranges(0).CellProvider.Value)
                    Assert.Equal("0000A1", ReadKeys.keyStrings(0).ProviderIdent)
                    ' Enter moves right, over the read-only Type column.
-                   Assert.Same(ReadFile.ranges(0).CellIndex, Grid.CurrentCell)
+                   Assert.Same(ReadFile.ranges(0).CellIndex, Ui.Grid.CurrentCell)
                End Sub)
     End Sub
 
@@ -38,12 +32,12 @@ Public Class GridTests
                    Ui.NewList("Seca")
                    Ui.AddEntry("0102030405060708090A0B0C0D0E0F10", "Two rows")
                    Ui.AddEntry("1122334455667788", "One row")
-                   Grid.CurrentCell = ReadFile.ranges(0).CellID
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
                    ' Down from the first row skips the entry's second row.
                    Press(Keys.Down)
-                   Assert.Same(ReadFile.ranges(1).CellID, Grid.CurrentCell)
+                   Assert.Same(ReadFile.ranges(1).CellID, Ui.Grid.CurrentCell)
                    Press(Keys.Up)
-                   Assert.Same(ReadFile.ranges(0).CellID, Grid.CurrentCell)
+                   Assert.Same(ReadFile.ranges(0).CellID, Ui.Grid.CurrentCell)
                End Sub)
     End Sub
 
@@ -53,15 +47,15 @@ Public Class GridTests
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
                    Dim preview As MethodInfo = GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
-                   Grid.Focus()
-                   preview.Invoke(Grid, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Shift Or Keys.Tab)})
+                   Ui.Grid.Focus()
+                   preview.Invoke(Ui.Grid, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Shift Or Keys.Tab)})
                    Assert.True(form.MainMenu.Focused)
                    preview.Invoke(form.MainMenu, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Tab)})
-                   Assert.True(Grid.Focused)
-                   preview.Invoke(Grid, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Tab)})
-                   Assert.False(Grid.Focused)
+                   Assert.True(Ui.Grid.Focused)
+                   preview.Invoke(Ui.Grid, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Tab)})
+                   Assert.False(Ui.Grid.Focused)
                    preview.Invoke(form.KeyToolBar, {New PreviewKeyDownEventArgs(Keys.Control Or Keys.Shift Or Keys.Tab)})
-                   Assert.True(Grid.Focused)
+                   Assert.True(Ui.Grid.Focused)
                End Sub)
     End Sub
 

@@ -38,7 +38,7 @@ Public Class OptionsTests
                    form.Width = 900
                    form.mnuAutoFit.PerformClick()
                    Assert.True(form.mnuAutoFit.Checked)
-                   Dim grid As newDataGridView = myKeyViewer
+                   Dim grid As newDataGridView = Ui.Grid
                    Assert.Equal(grid.Columns.Cast(Of DataGridViewColumn).Where(Function(column) column.Visible).Sum(Function(column) column.MinimumWidth), form.ClientSize.Width)
                End Sub)
     End Sub
@@ -54,7 +54,7 @@ Public Class OptionsTests
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
-                   Dim trayMenu As ContextMenuStrip = CType(GetType(frmMain).GetProperty("myNotifyIcon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip
+                   Dim trayMenu As ContextMenuStrip = Ui.TrayMenu(form)
                    Assert.Equal("Minimize", trayMenu.Items("trayMenuMinimize").Text)
                    trayMenu.Items(1).PerformClick()
                    Assert.False(form.IsDisposed)
@@ -80,7 +80,7 @@ Public Class OptionsTests
             Ui.Run(Sub()
                        Dim form As frmMain = Ui.Main
                        If Not form.mnuMinimizeToTray.Checked Then form.mnuMinimizeToTray.PerformClick()
-                       Dim trayMinimize As ToolStripItem = CType(GetType(frmMain).GetProperty("myNotifyIcon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip.Items("trayMenuMinimize")
+                       Dim trayMinimize As ToolStripItem = Ui.TrayMenu(form).Items("trayMenuMinimize")
                        trayMinimize.PerformClick()
                        AwaitState(form, FormWindowState.Minimized)
                        Assert.Equal(FormWindowState.Minimized, form.WindowState)

@@ -18,7 +18,7 @@ Public Class StartTests
                    Dim form As frmMain = Ui.Main
                    form.ToolComboCrypt.SelectedItem = "Seca"
                    form.ToolComboCrypt.SelectedItem = "BISS"
-                   Dim grid As newDataGridView = myKeyViewer
+                   Dim grid As newDataGridView = Ui.Grid
                    Assert.True(grid.Visible)
                    Assert.True(grid.ColumnFreq.Visible)
                    Assert.Equal("Save as BISS file", form.mnuSaveCryption.Text)

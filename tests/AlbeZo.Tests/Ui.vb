@@ -87,6 +87,18 @@ Friend Module Ui
         End Get
     End Property
 
+    ''' <summary>The program's key grid.</summary>
+    ReadOnly Property Grid() As newDataGridView
+        Get
+            Return myKeyViewer
+        End Get
+    End Property
+
+    ''' <summary>The menu of the main window's tray icon.</summary>
+    Function TrayMenu(ByVal form As frmMain) As ContextMenuStrip
+        Return CType(GetType(frmMain).GetProperty("myNotifyIcon", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), NotifyIcon).ContextMenuStrip
+    End Function
+
     ''' <summary>The main window with a new, empty key list showing the given cryption.</summary>
     Function NewList(ByVal cryption As String) As frmMain
         Dim form As frmMain = Main
@@ -103,7 +115,7 @@ Friend Module Ui
         Dim entry As New KeyString With {.Cryption = ReadKeys.currentCryption, .KeyLength = key.Length \ 2,
             .CA = ReadKeys.FindCA(ReadKeys.currentCryption), .ID = "00", .ProviderIdent = "000000",
             .Type = If(key.Length = 16, "00", "01"), .Index = "00", .Key = key, .Frequency = "11785", .ProviderName = name}
-        CType(myKeyViewer, newDataGridView).AddInsertKeyStringAndRange(True, rangeIndex, entry)
+        Grid.AddInsertKeyStringAndRange(True, rangeIndex, entry)
     End Sub
 
     ''' <summary>A path for a file in the tests' own temporary folder, with no file there.</summary>
