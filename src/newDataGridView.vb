@@ -289,8 +289,9 @@ Public Class newDataGridView : Inherits DataGridView
             ' Non-Name values are left-padded with zeros to the column's input length, for example
             ' "A" becomes "0A" and "1F" in Provider becomes "00001F".
             myControl.Text = New String(CStr(0), myControl.MaxLength - myControl.TextLength) & myControl.Text
-            CurrentCell.Value = myControl.Text
         End If
+        ' Mono validates the editor before the grid has pushed its text into the cell.
+        CurrentCell.Value = myControl.Text
         ' The KeyString is updated on every validation, not only when the value changed.
         ChangeKeyString(CType(CurrentCell, newTextBoxCell))
 
@@ -651,7 +652,10 @@ Public Class newDataGridView : Inherits DataGridView
         ' # and setting the sequence of selected ranges by rows.
         ' ####################################################################################
 
-        If CurrentRow IsNot Nothing AndAlso rowIndex > -1 Then
+        ' While RemoveSelectedRanges takes rows out, Mono moves the current cell off a row that goes,
+        ' and a row of the removed last range, or prevRow, may name a range no longer in the list.
+        If CurrentRow IsNot Nothing AndAlso rowIndex > -1 AndAlso _
+           CInt(Rows(rowIndex).Tag) < ReadFile.ranges.Count AndAlso CInt(prevRow.Tag) < ReadFile.ranges.Count Then
 
             Dim rang, prevRange As Range
             Dim selected As Boolean = True

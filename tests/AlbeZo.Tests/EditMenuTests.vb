@@ -80,6 +80,20 @@ Public Class EditMenuTests
     End Sub
 
     <Fact>
+    Public Sub DeletingTheLastEntryLeavesTheOneBefore()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("Seca")
+                   Ui.AddEntry("1122334455667788", "One")
+                   Ui.AddEntry("0102030405060708090A0B0C0D0E0F10", "Two rows")
+                   Ui.Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   form.mnuDelete.PerformClick()
+                   Assert.Equal({"One"}, ShownNames)
+                   Assert.Same(ReadFile.ranges(0).CellID, Ui.Grid.CurrentCell)
+                   Assert.True(form.Visible)
+               End Sub, DialogResult.Yes)
+    End Sub
+
+    <Fact>
     Public Sub InsertRowGoesBeforeTheCurrentEntryAndAddRowAtTheEnd()
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.NewList("Seca")

@@ -27,6 +27,23 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub NameTypedAndLeftForAnotherCellIsWrittenIntoTheEntry()
+        Ui.Run(Sub()
+                   Ui.NewList("Seca")
+                   Ui.AddEntry("1122334455667788", "Old")
+                   Ui.AddEntry("2222334455667788", "Other")
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellName
+                   Ui.Grid.BeginEdit(True)
+                   Ui.Grid.myControl.Focus()
+                   Ui.Grid.myControl.Text = "Alpha"
+                   ' A click on another cell: the grid takes the focus, then the cell becomes current.
+                   Ui.Grid.Focus()
+                   Ui.Grid.CurrentCell = ReadFile.ranges(1).CellID
+                   Assert.Equal("Alpha", ReadKeys.keyStrings(0).ProviderName)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub KeyboardMovesOverWholeEntries()
         Ui.Run(Sub()
                    Ui.NewList("Seca")
