@@ -616,6 +616,8 @@ Partial Public Class frmMain
         If Not KeyViewer.IsCurrentCellInEditMode Then
             KeyViewer.CurrentCell = KeyViewer.CurrentRange.CellName
             KeyViewer.BeginEdit(False)
+            ' Mono's editor selects its whole text when it takes the focus.
+            KeyViewer.myControl.SelectionStart = KeyViewer.myControl.TextLength
         End If
         KeyViewer.myControl.SelectedText = ChrW(176)
     End Sub

@@ -282,6 +282,27 @@ Public Class newDataGridView : Inherits DataGridView
 
     End Sub
 
+    ''' <summary>
+    ''' .NET passes the editor's keys, but for its arrows, Home, End and page keys, through
+    ''' ProcessDialogKey, and gives Enter and Escape to ProcessDataGridViewKey, which ends the edit,
+    ''' before the editor sees them; Mono gives them all to the editor.
+    ''' </summary>
+    Private Sub myControl_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles myControl.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+            Case Keys.Return, Keys.Escape
+                If IsCurrentCellInEditMode Then
+                    ' Mono's CancelEdit leaves the typed text in the editor, for Validating to write,
+                    ' and the focus in the hidden editor.
+                    If e.KeyCode = Keys.Escape Then myControl.Text = CStr(CurrentCell.Value)
+                    ProcessDataGridViewKey(e)
+                    Focus()
+                End If
+            Case Else
+                e.SuppressKeyPress = ProcessDialogKey(e.KeyData)
+        End Select
+    End Sub
+
     Private Sub myControl_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) _
     Handles myControl.Validating
 
@@ -341,8 +362,8 @@ Public Class newDataGridView : Inherits DataGridView
                     ' editing.
                     If e.KeyCode = Keys.Return AndAlso CurrentCell.IsInEditMode Or _
                        CurrentCell.OwningColumn.ReadOnly Then
-                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.Visible, _
-                                                    DataGridViewElementStates.None) AndAlso _
+                        ' Name is the last visible column (Mono's Columns.GetLastColumn gives Nothing).
+                        If CurrentCell.OwningColumn Is ColumnName AndAlso _
                                                     CurrentCell.IsInEditMode Then
                             ProcessHomeKey(e.KeyData)
                         Else
@@ -356,8 +377,7 @@ Public Class newDataGridView : Inherits DataGridView
 
                     If ModifierKeys = (Keys.Shift Or Keys.Control) Then
                         If e.KeyCode = Keys.End Then
-                            SetCurrentCellAddressCore(Columns.GetLastColumn(DataGridViewElementStates.Visible, _
-                            DataGridViewElementStates.None).Index, lastRowIndex, True, False, False)
+                            SetCurrentCellAddressCore(ColumnName.Index, lastRowIndex, True, False, False)
                         Else
                             SetCurrentCellAddressCore(0, 0, True, False, False)
                         End If
@@ -490,8 +510,7 @@ Public Class newDataGridView : Inherits DataGridView
                         End If
 
                     Else
-                        If CurrentCell.OwningColumn Is Columns.GetLastColumn(DataGridViewElementStates.Visible, _
-                                                    DataGridViewElementStates.None) Then
+                        If CurrentCell.OwningColumn Is ColumnName Then
                             myKey = Keys.Home
                             processed = ProcessHomeKey(e.KeyData)
                         Else
@@ -638,6 +657,14 @@ Public Class newDataGridView : Inherits DataGridView
     ''' </summary>
     Protected Overrides Sub OnCellMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono gives a header click neither OnCellMouseDown nor OnCellMouseUp, but raises this, whose
+    ''' base would sort the rows itself; .NET raises it only from the base OnCellMouseClick.
+    ''' </summary>
+    Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+        If e.Button = MouseButtons.Left Then Sorting(HeaderColumnIndex(e.ColumnIndex))
     End Sub
 
     ''' <summary>

@@ -143,7 +143,7 @@ Public Class EditMenuTests
     End Sub
 
     <Fact>
-    Public Sub AddSymbolPutsTheDegreeSignIntoTheName()
+    Public Sub AddSymbolPutsTheDegreeSignAfterTheName()
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "Astra")
@@ -151,32 +151,35 @@ Public Class EditMenuTests
                    form.mnuAddSymbol.PerformClick()
                    Assert.True(Ui.Grid.IsCurrentCellInEditMode)
                    Assert.Same(ReadFile.ranges(0).CellName, Ui.Grid.CurrentCell)
-                   Assert.Contains("°", Ui.Grid.myControl.Text)
+                   Assert.Equal("Astra°", Ui.Grid.myControl.Text)
                    Ui.Grid.EndEdit()
-                   Assert.Contains("°", ReadFile.ranges(0).CellName.Value)
+                   Assert.Equal("Astra°", ReadFile.ranges(0).CellName.Value)
                End Sub)
     End Sub
 
     <Fact>
-    Public Sub SortByNameReversesThenCancelRestoresAndFixRenumbers()
+    Public Sub SortByNameHeaderKeepsEntriesWholeReversesThenCancelRestoresAndFixRenumbers()
         Ui.Run(Sub()
-                   Dim form As frmMain = Ui.NewList("BISS")
-                   Ui.AddEntry("1122334455667788", "Beta")
+                   Dim form As frmMain = Ui.NewList("Seca")
+                   Ui.AddEntry("0102030405060708090A0B0C0D0E0F10", "Beta")
                    Ui.AddEntry("2222334455667788", "Alpha")
                    Ui.AddEntry("3322334455667788", "Gamma")
                    Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
-                   Dim rowNames As Func(Of String()) = Function() Enumerable.Range(0, 3).Select(Function(row) CStr(Ui.Grid(Ui.Grid.ColumnName.Index, row).Value)).ToArray
-                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
-                   Assert.Equal({"Alpha", "Beta", "Gamma"}, rowNames())
+                   ' Each row by the name of its entry, and the first key byte of the row.
+                   Dim rows As Func(Of String()) = Function() Enumerable.Range(0, 4).Select(Function(row) CStr(ReadFile.ranges(CInt(Ui.Grid.Rows(row).Tag)).CellName.Value & " " & Ui.Grid(Ui.Grid.ColumnKey1.Index, row).Value)).ToArray
+                   Dim header As Rectangle = Ui.Grid.GetCellDisplayRectangle(Ui.Grid.ColumnName.Index, -1, False)
+                   Dim clickName As Action = Sub() Ui.UserInput(Ui.Grid, New Point(header.X + header.Width \ 2, header.Y + header.Height \ 2), "click 1")
+                   clickName()
+                   Assert.Equal({"Alpha 22", "Beta 01", "Beta 09", "Gamma 33"}, rows())
                    Assert.True(form.mnuCancelSort.Enabled)
-                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
-                   Assert.Equal({"Gamma", "Beta", "Alpha"}, rowNames())
+                   clickName()
+                   Assert.Equal({"Gamma 33", "Beta 01", "Beta 09", "Alpha 22"}, rows())
                    form.mnuCancelSort.PerformClick()
-                   Assert.Equal({"Beta", "Alpha", "Gamma"}, rowNames())
+                   Assert.Equal({"Beta 01", "Beta 09", "Alpha 22", "Gamma 33"}, rows())
                    Assert.False(form.mnuFixSort.Enabled)
-                   Ui.Grid.Sorting(Ui.Grid.ColumnName.Index)
+                   clickName()
                    form.mnuFixSort.PerformClick()
-                   Assert.Equal({"1", "2", "3"}, Enumerable.Range(0, 3).Select(Function(row) CStr(Ui.Grid(0, row).Value)))
+                   Assert.Equal({"1", "2", Nothing, "3"}, Enumerable.Range(0, 4).Select(Function(row) CStr(Ui.Grid(0, row).Value)))
                    Assert.Equal({"Alpha", "Beta", "Gamma"}, ReadKeys.keyStrings.Select(Function(entry) entry.ProviderName))
                    Assert.Equal({"Alpha", "Beta", "Gamma"}, ShownNames)
                End Sub)

@@ -8,21 +8,26 @@ Public Class GridTests
     End Function
 
     <Fact>
-    Public Sub EditedCellIsHexZeroPaddedAndWrittenIntoTheEntry()
+    Public Sub EditedCellIsHexZeroPaddedAndWrittenIntoTheEntryAndEscapeCancels()
         Ui.Run(Sub()
                    Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
                    Ui.Grid.CurrentCell = ReadFile.ranges(0).CellProvider
-                   Press(Keys.F2)
-                   Dim dialogKey As MethodInfo = GetType(newDataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance)
-                   Assert.True(dialogKey.Invoke(Ui.Grid, {Keys.G}), "G is no hex digit: the grid swallows it")
-                   Assert.False(dialogKey.Invoke(Ui.Grid, {Keys.A}))
-                   Ui.Grid.myControl.Text = "A1"
-                   Press(Keys.Return)
+                   Ui.Grid.Focus()
+                   ' G is no hex digit: the grid swallows it.
+                   Ui.UserInput(Ui.Grid, Point.Empty, "key --delay 50 F2 g a 1 Return")
                    Assert.Equal("0000A1", ReadFile.ranges(0).CellProvider.Value)
                    Assert.Equal("0000A1", ReadKeys.keyStrings(0).ProviderIdent)
                    ' Enter moves right, over the read-only Type column.
                    Assert.Same(ReadFile.ranges(0).CellIndex, Ui.Grid.CurrentCell)
+                   Ui.UserInput(Ui.Grid, Point.Empty, "key --delay 50 7 Escape")
+                   Assert.False(Ui.Grid.IsCurrentCellInEditMode)
+                   Assert.Equal("00", ReadFile.ranges(0).CellIndex.Value)
+                   ' The grid keeps the keys after Escape; Enter in the last column wraps to the first.
+                   Ui.Grid.CurrentCell = ReadFile.ranges(0).CellName
+                   Ui.UserInput(Ui.Grid, Point.Empty, "key --delay 50 F2 z Return")
+                   Assert.Equal("z", ReadKeys.keyStrings(0).ProviderName)
+                   Assert.Same(ReadFile.ranges(0).CellID, Ui.Grid.CurrentCell)
                End Sub)
     End Sub
 

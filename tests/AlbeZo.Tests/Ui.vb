@@ -118,6 +118,20 @@ Friend Module Ui
         Grid.AddInsertKeyStringAndRange(True, rangeIndex, entry)
     End Sub
 
+    ''' <summary>
+    ''' Does what a user does with the pointer at a point of a control: xdotool's commands, such as
+    ''' "click 1" or "key F2 a Return"; then lets the window take the clicks and keys.
+    ''' </summary>
+    Sub UserInput(ByVal control As Control, ByVal point As Point, ByVal commands As String)
+        Dim screen As Point = control.PointToScreen(point)
+        Process.Start("xdotool", String.Format("mousemove {0} {1} {2}", screen.X, screen.Y, commands)).WaitForExit()
+        Dim until As Date = Now.AddSeconds(1)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
     ''' <summary>A path for a file in the tests' own temporary folder, with no file there.</summary>
     Function TempPath(ByVal name As String) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "AlbeZo.Tests")
