@@ -218,6 +218,10 @@ Partial Public Class frmMain
         ToolStandartSeparator.Visible = KeyViewer.Visible
         ToolButtonSave.Visible = KeyViewer.Visible
         ToolButtonPrint.Visible = False
+        ' Mono's toolbar panel keeps a toolbar's first width and lays its row out again, in TabIndex
+        ' order, only when a toolbar's size changes; the key toolbar then places its combo anew.
+        StandartToolBar.Width = StandartToolBar.PreferredSize.Width
+        KeyToolBar.PerformLayout()
         '*** End Toolbar
 
         StatusLabelSelected.Visible = KeyViewer.Visible

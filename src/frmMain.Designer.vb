@@ -622,7 +622,7 @@ Partial Class frmMain
         Me.KeyToolBar.Location = New System.Drawing.Point(205, 0)
         Me.KeyToolBar.Name = "KeyToolBar"
         Me.KeyToolBar.Size = New System.Drawing.Size(264, 25)
-        Me.KeyToolBar.TabIndex = 1
+        Me.KeyToolBar.TabIndex = 2
         '
         'ToolButtonInsertRows
         '
@@ -706,7 +706,7 @@ Partial Class frmMain
         Me.StandartToolBar.Location = New System.Drawing.Point(3, 0)
         Me.StandartToolBar.Name = "StandartToolBar"
         Me.StandartToolBar.Size = New System.Drawing.Size(202, 25)
-        Me.StandartToolBar.TabIndex = 2
+        Me.StandartToolBar.TabIndex = 1
         '
         'ToolButtonCreate
         '

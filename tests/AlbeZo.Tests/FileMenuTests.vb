@@ -14,6 +14,29 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub ToolbarsStandSideBySideWhileAListIsShown()
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.NewList("BISS")
+                   ' Twice: after Close the next list lays the toolbars out again.
+                   For Each pass As Integer In {1, 2}
+                       Application.DoEvents()
+                       For Each button As ToolStripItem In form.StandartToolBar.Items
+                           If button.Available Then
+                               Assert.Equal(ToolStripItemPlacement.Main, button.Placement)
+                               Dim bounds As Rectangle = button.Bounds
+                               bounds.Offset(form.StandartToolBar.Location)
+                               Assert.False(bounds.IntersectsWith(form.KeyToolBar.Bounds), button.Name & " lies under the key toolbar")
+                           End If
+                       Next
+                       Assert.True(form.ToolComboCrypt.Bounds.Left >= form.ToolButtonDeleteKey.Bounds.Right, "the combo stands after the key buttons")
+                       Assert.Equal("BISS", form.ToolComboCrypt.Text)
+                       form.mnuClose.PerformClick()
+                       form.mnuCreate.PerformClick()
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SavedListComesBackWhenOpened()
         Dim path As String = Ui.TempPath("list.xml")
         Ui.Run(Sub()
