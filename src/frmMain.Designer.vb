@@ -345,7 +345,7 @@ Partial Class frmMain
         'mnuCancelSort
         '
         Me.mnuCancelSort.Name = "mnuCancelSort"
-        Me.mnuCancelSort.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
+        Me.mnuCancelSort.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
         Me.mnuCancelSort.Size = New System.Drawing.Size(174, 22)
         Me.mnuCancelSort.Text = "14"
         '
@@ -611,7 +611,7 @@ Partial Class frmMain
         'ContextMenuCancelSort
         '
         Me.ContextMenuCancelSort.Name = "ContextMenuCancelSort"
-        Me.ContextMenuCancelSort.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
+        Me.ContextMenuCancelSort.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
         Me.ContextMenuCancelSort.Size = New System.Drawing.Size(174, 22)
         Me.ContextMenuCancelSort.Text = "14"
         '

@@ -159,22 +159,28 @@ Public Class EditMenuTests
 
     <Fact>
     Public Sub SortByNameHeaderKeepsEntriesWholeReversesThenCancelRestoresAndFixRenumbers()
+        ' Each row by the name of its entry, and the first key byte of the row.
+        Dim rows As Func(Of String()) = Function() Enumerable.Range(0, 4).Select(Function(row) CStr(ReadFile.ranges(CInt(Ui.Grid.Rows(row).Tag)).CellName.Value & " " & Ui.Grid(Ui.Grid.ColumnKey1.Index, row).Value)).ToArray
+        Dim clickName As Action = Sub()
+                                      Dim header As Rectangle = Ui.Grid.GetCellDisplayRectangle(Ui.Grid.ColumnName.Index, -1, False)
+                                      Ui.UserInput(Ui.Grid, New Point(header.X + header.Width \ 2, header.Y + header.Height \ 2), "click 1")
+                                  End Sub
         Ui.Run(Sub()
                    Dim form As frmMain = Ui.NewList("Seca")
                    Ui.AddEntry("0102030405060708090A0B0C0D0E0F10", "Beta")
                    Ui.AddEntry("2222334455667788", "Alpha")
                    Ui.AddEntry("3322334455667788", "Gamma")
                    Ui.Grid.CurrentCell = ReadFile.ranges(0).CellID
-                   ' Each row by the name of its entry, and the first key byte of the row.
-                   Dim rows As Func(Of String()) = Function() Enumerable.Range(0, 4).Select(Function(row) CStr(ReadFile.ranges(CInt(Ui.Grid.Rows(row).Tag)).CellName.Value & " " & Ui.Grid(Ui.Grid.ColumnKey1.Index, row).Value)).ToArray
-                   Dim header As Rectangle = Ui.Grid.GetCellDisplayRectangle(Ui.Grid.ColumnName.Index, -1, False)
-                   Dim clickName As Action = Sub() Ui.UserInput(Ui.Grid, New Point(header.X + header.Width \ 2, header.Y + header.Height \ 2), "click 1")
                    clickName()
                    Assert.Equal({"Alpha 22", "Beta 01", "Beta 09", "Gamma 33"}, rows())
                    Assert.True(form.mnuCancelSort.Enabled)
                    clickName()
                    Assert.Equal({"Gamma 33", "Beta 01", "Beta 09", "Alpha 22"}, rows())
-                   form.mnuCancelSort.PerformClick()
+               End Sub)
+        ' Cancel sort's own keys, which Close (Alt+C) does not share.
+        Ui.ShortcutInput("alt+s")
+        Ui.Run(Sub()
+                   Dim form As frmMain = Ui.Main
                    Assert.Equal({"Beta 01", "Beta 09", "Alpha 22", "Gamma 33"}, rows())
                    Assert.False(form.mnuFixSort.Enabled)
                    clickName()

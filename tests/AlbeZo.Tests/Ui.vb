@@ -132,6 +132,15 @@ Friend Module Ui
         Loop While Now < until
     End Sub
 
+    ''' <summary>
+    ''' Keys that xdotool types while no test action runs, so that the program's own message loop
+    ''' takes them: DoEvents hands no key to the menus' shortcuts.
+    ''' </summary>
+    Sub ShortcutInput(ByVal keys As String)
+        Process.Start("xdotool", "key " & keys).WaitForExit()
+        Thread.Sleep(1000)
+    End Sub
+
     ''' <summary>A path for a file in the tests' own temporary folder, with no file there.</summary>
     Function TempPath(ByVal name As String) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "AlbeZo.Tests")
