@@ -1909,11 +1909,13 @@ Public Class newDataGridView : Inherits DataGridView
 
                 If newKeyLength Then
                     ' 16 = 15 header characters + ";". A name of up to colNameMaxInputLength
-                    ' characters may follow the first 16 key characters.
+                    ' characters, after the 5-digit frequency of a BISS text, may follow the
+                    ' first 16 key characters.
                     Dim len As Integer = newKeyLength * 2 + 16
 
                     If str.Length >= len AndAlso _
-                       str.Length <= len + colNameMaxInputLength Then
+                       str.Length <= len + colNameMaxInputLength + _
+                       CInt(IIf(ReadKeys.FindCryptionWithChar(Mid(str, 1, 1)) = My.Resources.BISS, ColumnFreq.MaxInputLength, 0)) Then
 
                         ' The first 16 key characters are followed by the name and ";". Skipping
                         ' str.Length - len name characters lands on the rest of the key. Example:
@@ -2035,9 +2037,11 @@ Public Class newDataGridView : Inherits DataGridView
                                     ' #####  Length of key string ######
                                     len = lenID * 2 + _
                                            ((lenID \ 8) - 1) * 22 + 22
+                                    If ReadKeys.currentCryption = My.Resources.BISS Then len += ColumnFreq.MaxInputLength + 1
                                     ' This is the minimum text length for one entry in the Copy
                                     ' format. The first line holds a 20-character prefix, 16 hex
-                                    ' characters, a space and ";". Each further row adds CRLF, 20
+                                    ' characters, a space and ";", and in BISS the 5-digit
+                                    ' frequency and a space. Each further row adds CRLF, 20
                                     ' spaces and 16 hex characters, which is 38 characters.
                                     ' Example: a 16-byte key gives 32 + 22 + 22 = 76.
                                     If str.Length >= len Then

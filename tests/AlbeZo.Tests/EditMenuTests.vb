@@ -15,7 +15,8 @@ Public Class EditMenuTests
                    Dim form As frmMain = Ui.NewList("BISS")
                    Ui.AddEntry("1122334455667788", "One")
                    Ui.AddEntry("2222334455667788", "Two")
-                   Ui.AddEntry("3322334455667788", "Three")
+                   ' A name longer than BISS lets one type, as a key file may hold, on the last entry.
+                   Ui.AddEntry("3322334455667788", "Three, a longer name")
                    form.mnuSelectAll.PerformClick()
                    Assert.Equal(3, Ui.Grid.selectedRanges.Count)
                    Assert.Equal("Selected keys: 3", form.StatusLabelSelected.Text)
