@@ -1069,6 +1069,7 @@ Public Class newDataGridView : Inherits DataGridView
                                                      colorBottom)
 
         e.Graphics.FillRectangle(lGB, rec)
+        lGB.Dispose()
 
         Dim paintParts As DataGridViewPaintParts = DataGridViewPaintParts.ContentBackground Or _
                    DataGridViewPaintParts.ContentForeground Or _
@@ -1079,11 +1080,12 @@ Public Class newDataGridView : Inherits DataGridView
         e.Paint(rec, paintParts)
 
         ' # Draw Borders
-        Dim borderPen As New Pen(New SolidBrush(GridColor))
+        Dim borderPen As New Pen(GridColor)
         ' The rectangle is shifted one pixel left so neighbouring headers share a border line.
         Dim rectBorder As New Rectangle(rec.X - 1, rec.Y, rec.Width, rec.Height - 1)
 
         e.Graphics.DrawRectangle(borderPen, rectBorder)
+        borderPen.Dispose()
 
         ' # Writting 
         If e.ColumnIndex = ColumnKey1.Index Then PaintText(e, rec, "KeyData")
@@ -1097,7 +1099,7 @@ Public Class newDataGridView : Inherits DataGridView
     Private Sub PaintText _
     (ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs, ByVal rec As Rectangle, ByVal headerText As String)
 
-        Using strForm As New StringFormat
+        Using strForm As New StringFormat, textBrush As New SolidBrush(ColumnHeadersDefaultCellStyle.ForeColor)
 
             With strForm
                 Select Case ColumnHeadersDefaultCellStyle.Alignment
@@ -1114,7 +1116,7 @@ Public Class newDataGridView : Inherits DataGridView
             End With
             e.Graphics.DrawString _
                     (headerText, ColumnHeadersDefaultCellStyle.Font, _
-                     New SolidBrush(ColumnHeadersDefaultCellStyle.ForeColor), rec, strForm)
+                     textBrush, rec, strForm)
 
         End Using
 
@@ -1952,7 +1954,7 @@ Public Class newDataGridView : Inherits DataGridView
 
         ' Removes all whitespace and control characters, so pasted keys may contain spaces and
         ' line breaks.
-        Dim newStr As String = Nothing
+        Dim newStr As String = ""
 
         For Each ch As Char In str
             If Not [Char].IsWhiteSpace(ch) AndAlso _
@@ -2289,7 +2291,7 @@ Public Class newDataGridView : Inherits DataGridView
                 If ncol = ColumnName.Index Then
                     Select Case key
 
-                        Case Keys.A To Keys.Z ' Caps Lock = on 
+                        Case Keys.A To Keys.Z, Keys.Space ' Caps Lock = on 
 
                             IsPossibleKey = True
 
