@@ -2074,7 +2074,7 @@ Public Class newDataGridView : Inherits DataGridView
 
                                                 strBuff = ClearedName(strBuff)
                                                 If ReadKeys.currentCryption = My.Resources.BISS Then
-                                                    If strBuff.Length < 5 Then Exit Do
+                                                    If Strings.Len(strBuff) < 5 Then Exit Do
                                                     If Not IsNumeric(Mid(strBuff, 1, 5)) Then Exit Do
                                                 End If
 

@@ -35,17 +35,20 @@ Public Class EditMenuTests
                    Ui.AddEntry("1122334455667788", "One")
                    Clipboard.SetText("S 0100 000000 00 00 1122334455667788 Seca;")
                    form.mnuPaste.PerformClick()
-                   ' Unreadable: no entry at all, a key type that BISS has not, a BISS name without its frequency.
+                   ' Unreadable: no entry at all, a key type that BISS has not, a BISS name without its frequency,
+                   ' a BISS entry with neither, before blank lines.
                    For Each text As String In {"not an entry",
                                                "B 2600 000000 01 00 1122334455667788 11785 Sixteen;" & vbCrLf & Space(20) & "1122334455667788",
-                                               "B 2600 000000 00 00 1122334455667788 No frequency;"}
+                                               "B 2600 000000 00 00 1122334455667788 No frequency;",
+                                               "B 2600 000000 00 00 1122334455667788 ;" & vbCrLf & vbCrLf & vbCrLf}
                        Clipboard.SetText(text)
                        form.mnuPaste.PerformClick()
                    Next
                    Assert.Equal({"Paste keys|" & String.Format(Global.AlbeZo.My.Resources.PasteOtherCryption, "Seca"),
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
-                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages.Take(4))
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages.Take(5))
                    Assert.Single(ReadFile.ranges)
                    ' In an open editor, the text must suit the cell.
                    Ui.Grid.CurrentCell = ReadFile.ranges(0).CellFreq
@@ -58,7 +61,7 @@ Public Class EditMenuTests
                    Assert.Equal("12345", Ui.Grid.myControl.Text)
                    Ui.Grid.CancelEdit()
                    Ui.Grid.EndEdit()
-               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
+               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
     End Sub
 
     <Fact>
