@@ -2055,8 +2055,9 @@ Public Class newDataGridView : Inherits DataGridView
                                         ' indx is the position of the first ";", which closes the
                                         ' first line. The name sits between column 38 and that
                                         ' ";". For example, a ";" at 45 gives a name of 45 - 38 =
-                                        ' 7 characters.
-                                        If indx Then
+                                        ' 7 characters. A ";" before column 38 leaves the entry
+                                        ' unreadable.
+                                        If indx >= 38 Then
                                             ' ## Shift to check of KeyString ##
                                             ind = CInt(IIf(str.Length > len + colNameMaxInputLength, InStr(str, vbCrLf & vbCrLf), str.Length + 1))
                                             ' If the text is longer than one entry plus a full

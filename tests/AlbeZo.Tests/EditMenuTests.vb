@@ -36,11 +36,12 @@ Public Class EditMenuTests
                    Clipboard.SetText("S 0100 000000 00 00 1122334455667788 Seca;")
                    form.mnuPaste.PerformClick()
                    ' Unreadable: no entry at all, a key type that BISS has not, a BISS name without its frequency,
-                   ' a BISS entry with neither, before blank lines.
+                   ' a BISS entry with neither, before blank lines, and one whose ";" follows its key at once.
                    For Each text As String In {"not an entry",
                                                "B 2600 000000 01 00 1122334455667788 11785 Sixteen;" & vbCrLf & Space(20) & "1122334455667788",
                                                "B 2600 000000 00 00 1122334455667788 No frequency;",
-                                               "B 2600 000000 00 00 1122334455667788 ;" & vbCrLf & vbCrLf & vbCrLf}
+                                               "B 2600 000000 00 00 1122334455667788 ;" & vbCrLf & vbCrLf & vbCrLf,
+                                               "B 2600 000000 00 00 1122334455667788;" & vbCrLf & vbCrLf & vbCrLf & vbCrLf}
                        Clipboard.SetText(text)
                        form.mnuPaste.PerformClick()
                    Next
@@ -48,7 +49,8 @@ Public Class EditMenuTests
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
                                  "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
-                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages.Take(5))
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable,
+                                 "Paste keys|" & Global.AlbeZo.My.Resources.PasteNotReadable}, Ui.Messages.Take(6))
                    Assert.Single(ReadFile.ranges)
                    ' In an open editor, the text must suit the cell.
                    Ui.Grid.CurrentCell = ReadFile.ranges(0).CellFreq
@@ -61,7 +63,7 @@ Public Class EditMenuTests
                    Assert.Equal("12345", Ui.Grid.myControl.Text)
                    Ui.Grid.CancelEdit()
                    Ui.Grid.EndEdit()
-               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
+               End Sub, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
     End Sub
 
     <Fact>
