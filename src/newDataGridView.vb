@@ -123,12 +123,11 @@ Public Class newDataGridView : Inherits DataGridView
 
         If e.RowIndex < 0 Then
 
-            Dim recHead As Rectangle = New Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width, e.CellBounds.Height)
+            Dim recHead As Rectangle = e.CellBounds
             ' The eight key headers are drawn as one: Key1 paints a header eight columns wide, and
             ' Key2-Key8 paint nothing. Example: 8 × 24 = 192 pixels.
-            Dim bl_Down As Boolean = If(e.ColumnIndex > ColumnKey1.Index AndAlso _
-                                     e.ColumnIndex <= ColumnKey8.Index, _
-                                     False, True)
+            Dim bl_Down As Boolean = Not (e.ColumnIndex > ColumnKey1.Index AndAlso _
+                                     e.ColumnIndex <= ColumnKey8.Index)
             Dim backColorTop As Color, backColorBottom As Color
 
             If bl_Down Then
@@ -254,8 +253,8 @@ Public Class newDataGridView : Inherits DataGridView
             .MaxLength = colPro.MaxInputLength
             ' Name and Type keep the typed case, and all other columns are forced to upper-case
             ' hex.
-            .CharacterCasing = CType(CInt(IIf(colPro.Index = ColumnName.Index Or colPro.Index = ColumnType.Index, _
-                                              CharacterCasing.Normal, CharacterCasing.Upper)), CharacterCasing)
+            .CharacterCasing = If(colPro.Index = ColumnName.Index Or colPro.Index = ColumnType.Index, _
+                                  CharacterCasing.Normal, CharacterCasing.Upper)
             .BorderStyle = BorderStyle.Fixed3D
             .Dock = DockStyle.Fill
         End With
@@ -309,7 +308,7 @@ Public Class newDataGridView : Inherits DataGridView
         If CurrentCellAddress.X <> ColumnName.Index Then ' # Filling zeros before edit string
             ' Non-Name values are left-padded with zeros to the column's input length, for example
             ' "A" becomes "0A" and "1F" in Provider becomes "00001F".
-            myControl.Text = New String(CStr(0), myControl.MaxLength - myControl.TextLength) & myControl.Text
+            myControl.Text = New String("0"c, myControl.MaxLength - myControl.TextLength) & myControl.Text
         End If
         ' Mono validates the editor before the grid has pushed its text into the cell.
         CurrentCell.Value = myControl.Text
@@ -635,15 +634,14 @@ Public Class newDataGridView : Inherits DataGridView
 
                     ' A right click is passed on as a left click, so it also moves the current
                     ' cell and the selection.
-                    Dim buttons As MouseButtons = CType(CInt(IIf(e.Button = MouseButtons.Right, _
+                    Dim buttons As MouseButtons = If(e.Button = MouseButtons.Right, _
                                                        MouseButtons.Left, _
-                                                       e.Button)), MouseButtons)
-                    Dim e2 As New DataGridViewCellMouseEventArgs _
-                    (.ColumnIndex, .RowIndex, .X, .Y, _
-                        New MouseEventArgs(buttons, .Clicks, 0, 0, .Delta))
+                                                       e.Button)
 
                     EndEdit()
-                    e = e2
+                    e = New DataGridViewCellMouseEventArgs _
+                    (.ColumnIndex, .RowIndex, .X, .Y, _
+                        New MouseEventArgs(buttons, .Clicks, 0, 0, .Delta))
                 End If
             End If
             MyBase.OnCellMouseDown(e)
@@ -1301,7 +1299,7 @@ Public Class newDataGridView : Inherits DataGridView
             If sorted_Column = cIndex Then
                 ' Clicking the already sorted column flips the order. CancelSort sets -1 so that
                 ' Sorting(0) does not flip.
-                sort_Order = CType(CInt(IIf(sort_Order = SortOrder.Ascending, SortOrder.Descending, SortOrder.Ascending)), SortOrder)
+                sort_Order = If(sort_Order = SortOrder.Ascending, SortOrder.Descending, SortOrder.Ascending)
             End If
             sorted_Column = cIndex
 
@@ -1433,7 +1431,7 @@ Public Class newDataGridView : Inherits DataGridView
                 ' The colour toggles on each range's first row, the only one with a number, so
                 ' neighbouring ranges alternate.
                 If Rows(indx).Cells(0).Value <> Nothing Then bl_color = Not bl_color
-                Rows(indx).DefaultCellStyle.BackColor = CType(IIf(bl_color, rowColor, defColor), Color)
+                Rows(indx).DefaultCellStyle.BackColor = If(bl_color, rowColor, defColor)
             Next
         End If
 
@@ -1443,7 +1441,7 @@ Public Class newDataGridView : Inherits DataGridView
     Public Sub Write()
 
 
-        If frmMain Is Nothing = False Then
+        If frmMain IsNot Nothing Then
             With Me
 
                 ReadFile.filtering = True
@@ -1825,7 +1823,7 @@ Public Class newDataGridView : Inherits DataGridView
             ' layout.
             str += ReadKeys.FindCryptSymbol(ReadKeys.currentCryption) & " " & key.CA & key.ID & " " & _
                   key.ProviderIdent & " " & key.Type & " " & key.Index & " " & Mid(key.Key, 1, 16) & " " & _
-            CStr(IIf(ReadKeys.currentCryption = My.Resources.BISS, key.Frequency & " ", Nothing)) & _
+            If(ReadKeys.currentCryption = My.Resources.BISS, key.Frequency & " ", Nothing) & _
             key.ProviderName & ";"
 
             For i = 1 To rng.RowCount - 1
@@ -1901,7 +1899,7 @@ Public Class newDataGridView : Inherits DataGridView
             If IsHexString(str) Then ' if paste only key without descrition of key
 
                 ' 0 = accepted, 3 = hex but the wrong length for this entry's key.
-                myERROR = CByte(IIf(str.Length = keyLength * 2, 0, 3))
+                myERROR = If(str.Length = keyLength * 2, 0, 3)
 
             Else
 
@@ -1917,7 +1915,7 @@ Public Class newDataGridView : Inherits DataGridView
 
                     If str.Length >= len AndAlso _
                        str.Length <= len + colNameMaxInputLength + _
-                       CInt(IIf(ReadKeys.FindCryptionWithChar(Mid(str, 1, 1)) = My.Resources.BISS, ColumnFreq.MaxInputLength, 0)) Then
+                       If(ReadKeys.FindCryptionWithChar(Mid(str, 1, 1)) = My.Resources.BISS, ColumnFreq.MaxInputLength, 0) Then
 
                         ' The first 16 key characters are followed by the name and ";". Skipping
                         ' str.Length - len name characters lands on the rest of the key. Example:
@@ -1926,7 +1924,7 @@ Public Class newDataGridView : Inherits DataGridView
                         str = Mid(str, 16, 16) & _
                             Mid(str, 33 + str.Length - len, newKeyLength * 2 - 16)
 
-                        If IsHexString(str) Then myERROR = CByte(IIf(str.Length = keyLength * 2, 0, 3))
+                        If IsHexString(str) Then myERROR = If(str.Length = keyLength * 2, 0, 3)
 
                     End If
 
@@ -2059,7 +2057,7 @@ Public Class newDataGridView : Inherits DataGridView
                                         ' unreadable.
                                         If indx >= 38 Then
                                             ' ## Shift to check of KeyString ##
-                                            ind = CInt(IIf(str.Length > len + colNameMaxInputLength, InStr(str, vbCrLf & vbCrLf), str.Length + 1))
+                                            ind = If(str.Length > len + colNameMaxInputLength, InStr(str, vbCrLf & vbCrLf), str.Length + 1)
                                             ' If the text is longer than one entry plus a full
                                             ' name, the entry ends at the first blank line.
                                             ' Otherwise the whole rest of the text is taken. Mid
@@ -2224,7 +2222,7 @@ Public Class newDataGridView : Inherits DataGridView
         ElseIf prevRowIndex < 0 Then
             Return nextRowIndex
         Else
-            Return CInt(IIf(Math.Abs(prevRowIndex - rowIndex) < Math.Abs(nextRowIndex - rowIndex), prevRowIndex, nextRowIndex))
+            Return If(Math.Abs(prevRowIndex - rowIndex) < Math.Abs(nextRowIndex - rowIndex), prevRowIndex, nextRowIndex)
         End If
 
     End Function
@@ -2247,7 +2245,7 @@ Public Class newDataGridView : Inherits DataGridView
     Private Function HeaderColumnIndex(ByVal colIndex As Integer) As Integer
 
         ' # For transmission of motion header
-        Return CInt(IIf(IsMergeColumn(colIndex), ColumnKey1.Index, colIndex))
+        Return If(IsMergeColumn(colIndex), ColumnKey1.Index, colIndex)
 
     End Function
 
@@ -2256,9 +2254,8 @@ Public Class newDataGridView : Inherits DataGridView
 
         ' # For transmission of motion header
 
-        Return CBool(IIf(colIndex >= ColumnKey1.Index AndAlso _
-                         colIndex <= ColumnKey8.Index, _
-                         True, False))
+        Return colIndex >= ColumnKey1.Index AndAlso _
+               colIndex <= ColumnKey8.Index
 
     End Function
 
