@@ -6,7 +6,7 @@ Partial Public Class frmMain
 
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolComboCrypt As System.Windows.Forms.ToolStripComboBox
-    Private Const defaultRowCount = 28
+    Private Const topPanelMinHeight = 28
     Private WithEvents KeyViewer As New newDataGridView
     Private WithEvents myNotifyIcon As New NotifyIcon
     Private WithEvents trayMenuExit As New ToolStripMenuItem
@@ -46,7 +46,7 @@ Partial Public Class frmMain
         KeyViewer.ContextMenuStrip = Me.ContextMenuKeyViewer
         ' This keeps the top tool strip panel at least 28 pixels tall, even when its toolbars are
         ' hidden.
-        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, defaultRowCount)
+        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, topPanelMinHeight)
         For Each cryption As String In cryptions
             If cryption <> Unknown Then ToolComboCrypt.Items.Add(cryption)
         Next
@@ -250,12 +250,12 @@ Partial Public Class frmMain
                 KeyViewer.ColumnFreq.Visible = True
                 ' In BISS mode the name and frequency share 24 characters, with one left for a
                 ' separator. For example, a frequency limit of 8 leaves 15 for the name.
-                KeyViewer.ColumnName.MaxInputLength = 24 - KeyViewer.ColumnFreq.MaxInputLength - 1
-                KeyViewer.ColumnName.MinimumWidth = 176 - KeyViewer.ColumnFreq.MinimumWidth + 2
+                KeyViewer.ColumnName.MaxInputLength = newDataGridView.colNameMaxInputLength - KeyViewer.ColumnFreq.MaxInputLength - 1
+                KeyViewer.ColumnName.MinimumWidth = newDataGridView.colNameMinWidth - KeyViewer.ColumnFreq.MinimumWidth + 2
             Else
                 KeyViewer.ColumnFreq.Visible = False
-                KeyViewer.ColumnName.MaxInputLength = 24
-                KeyViewer.ColumnName.MinimumWidth = 176
+                KeyViewer.ColumnName.MaxInputLength = newDataGridView.colNameMaxInputLength
+                KeyViewer.ColumnName.MinimumWidth = newDataGridView.colNameMinWidth
             End If
             ' Setting SelectedItem in the constructor raises this handler before Load. The
             ' formLoaded guard keeps that first selection from writing back to the registry.

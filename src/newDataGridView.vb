@@ -985,16 +985,16 @@ Public Class newDataGridView : Inherits DataGridView
                         .HeaderText = "№"
 
                     Case 1
-                        .MinimumWidth = colNameMaxInputLength
-                        .Width = colNameMaxInputLength
+                        .MinimumWidth = 24
+                        .Width = 24
                         .MaxInputLength = 2
                         .ReadOnly = True
                         .Name = "ColumnCA"
                         .HeaderText = "CA"
 
                     Case 2
-                        .MinimumWidth = colNameMaxInputLength
-                        .Width = colNameMaxInputLength
+                        .MinimumWidth = 24
+                        .Width = 24
                         .MaxInputLength = 2
                         .Name = "ColumnID"
                         .HeaderText = "ID"
@@ -1041,9 +1041,8 @@ Public Class newDataGridView : Inherits DataGridView
                         .DefaultCellStyle.ForeColor = Color.Red
                         .DefaultCellStyle.SelectionForeColor = Color.Red
                         .MaxInputLength = 2
-                        .MinimumWidth = colNameMaxInputLength
-                        .Width = colNameMaxInputLength
-                        .MaxInputLength = 2
+                        .MinimumWidth = 24
+                        .Width = 24
                         .HeaderText = ""
 
                 End Select
@@ -2330,7 +2329,7 @@ Public Class newDataGridView : Inherits DataGridView
             Dim aChar As Integer = Asc(myChar)
 
             Select Case aChar
-                Case 32 To 126, colNameMinWidth ' Latin letters and other symbols
+                Case 32 To 126, 176 ' Latin letters, other symbols and the degree sign
                     IsGoodChar = True
             End Select
 
