@@ -126,11 +126,11 @@ Public Class newDataGridView : Inherits DataGridView
             Dim recHead As Rectangle = e.CellBounds
             ' The eight key headers are drawn as one: Key1 paints a header eight columns wide, and
             ' Key2-Key8 paint nothing. Example: 8 × 24 = 192 pixels.
-            Dim bl_Down As Boolean = Not (e.ColumnIndex > ColumnKey1.Index AndAlso _
+            Dim paintHeader As Boolean = Not (e.ColumnIndex > ColumnKey1.Index AndAlso _
                                      e.ColumnIndex <= ColumnKey8.Index)
             Dim backColorTop As Color, backColorBottom As Color
 
-            If bl_Down Then
+            If paintHeader Then
 
                 If e.ColumnIndex = ColumnKey1.Index Then
                     recHead.Width = recHead.Width * 8
@@ -246,14 +246,14 @@ Public Class newDataGridView : Inherits DataGridView
     Handles MyBase.EditingControlShowing
 
         ' # Setting parameters for myControl
-        Dim colPro As NewColumn = CType(CurrentCell.OwningColumn, NewColumn)
+        Dim column As NewColumn = CType(CurrentCell.OwningColumn, NewColumn)
 
         myControl = CType(e.Control, DataGridViewTextBoxEditingControl)
         With myControl
-            .MaxLength = colPro.MaxInputLength
+            .MaxLength = column.MaxInputLength
             ' Name and Type keep the typed case, and all other columns are forced to upper-case
             ' hex.
-            .CharacterCasing = If(colPro.Index = ColumnName.Index Or colPro.Index = ColumnType.Index, _
+            .CharacterCasing = If(column.Index = ColumnName.Index Or column.Index = ColumnType.Index, _
                                   CharacterCasing.Normal, CharacterCasing.Upper)
             .BorderStyle = BorderStyle.Fixed3D
             .Dock = DockStyle.Fill
@@ -1057,16 +1057,16 @@ Public Class newDataGridView : Inherits DataGridView
     ByVal colorTop As Color, ByVal colorBottom As Color)
 
         ' Both points share X, so the gradient runs top to bottom only.
-        Dim bPoint As Point = New Point(rec.X + 50, rec.Y + 1)
-        Dim ePoint As Point = New Point(rec.X + 50, rec.Y + rec.Height - 1)
+        Dim startPoint As Point = New Point(rec.X + 50, rec.Y + 1)
+        Dim endPoint As Point = New Point(rec.X + 50, rec.Y + rec.Height - 1)
 
-        Dim lGB As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush _
-                                                  (bPoint, ePoint, _
+        Dim gradientBrush As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush _
+                                                  (startPoint, endPoint, _
                                                      colorTop, _
                                                      colorBottom)
 
-        e.Graphics.FillRectangle(lGB, rec)
-        lGB.Dispose()
+        e.Graphics.FillRectangle(gradientBrush, rec)
+        gradientBrush.Dispose()
 
         Dim paintParts As DataGridViewPaintParts = DataGridViewPaintParts.ContentBackground Or _
                    DataGridViewPaintParts.ContentForeground Or _
@@ -1420,7 +1420,7 @@ Public Class newDataGridView : Inherits DataGridView
     ' # Row color formatting, says on two different ranges, better visualization
     Public Sub RowFormating()
 
-        Dim bl_color As Boolean
+        Dim shaded As Boolean
         Dim rCount As Integer = Rows.GetRowCount(DataGridViewElementStates.Visible)
 
         If rCount > 0 Then
@@ -1429,8 +1429,8 @@ Public Class newDataGridView : Inherits DataGridView
             For indx As Integer = 0 To rCount - 1
                 ' The colour toggles on each range's first row, the only one with a number, so
                 ' neighbouring ranges alternate.
-                If Rows(indx).Cells(0).Value <> Nothing Then bl_color = Not bl_color
-                Rows(indx).DefaultCellStyle.BackColor = If(bl_color, rowColor, defColor)
+                If Rows(indx).Cells(0).Value <> Nothing Then shaded = Not shaded
+                Rows(indx).DefaultCellStyle.BackColor = If(shaded, rowColor, defColor)
             Next
         End If
 
@@ -1682,16 +1682,16 @@ Public Class newDataGridView : Inherits DataGridView
 
     Public Sub Delete(ByVal cut As Boolean)
 
-        Dim SS As Integer
-        Dim SL As Integer
+        Dim selStart As Integer
+        Dim selLength As Integer
 
         If CurrentCell.IsInEditMode Then
-            SS = myControl.SelectionStart
-            SL = myControl.SelectionLength
+            selStart = myControl.SelectionStart
+            selLength = myControl.SelectionLength
             ' With no selection, the character after the caret is removed. Example: "ABCD" with
             ' caret 1 gives "ACD". With a selection of 2 from 1, it gives "AD".
-            myControl.Text = Mid(myControl.Text, 1, SS) & Mid(myControl.Text, SS + SL + IIf(SL = 0, 2, 1))
-            myControl.SelectionStart = SS
+            myControl.Text = Mid(myControl.Text, 1, selStart) & Mid(myControl.Text, selStart + selLength + IIf(selLength = 0, 2, 1))
+            myControl.SelectionStart = selStart
         Else
             If Not cut Then
                 If Not MyMsgBox.Show(My.Resources.Delete_Rows, My.Resources.RowsDeleting, _
@@ -1865,7 +1865,7 @@ Public Class newDataGridView : Inherits DataGridView
 
 
     ' # Pasting from clipboard to edit control
-    Public Sub PasteInControl(ByVal myStr As String, ByRef my_ERROR As Byte)
+    Public Sub PasteInControl(ByVal myStr As String, ByRef myError As Byte)
 
         ' The text is cut to the editor's length, and one invalid character rejects the whole
         ' paste with the editor text unchanged.
@@ -1874,7 +1874,7 @@ Public Class newDataGridView : Inherits DataGridView
 
         For Each ch As Char In myStr
             If Not IsGoodChar(ch, colInd) Then
-                my_ERROR = 1 : Exit Sub
+                myError = 1 : Exit Sub
             End If
         Next
         myControl.Text = myStr
@@ -1883,11 +1883,11 @@ Public Class newDataGridView : Inherits DataGridView
 
 
     ' # Possibility to insert ready bytes of key from clipboard to cells
-    Public Sub PasteKey(ByVal str As String, ByRef myERROR As Byte)
+    Public Sub PasteKey(ByVal str As String, ByRef myError As Byte)
 
         ' Starts as failure. Only an exact-length hex key clears it, and the cells are written
         ' only then.
-        myERROR = 1
+        myError = 1
         Dim rng As Range = CurrentRange()
         ClearString(str)
 
@@ -1898,7 +1898,7 @@ Public Class newDataGridView : Inherits DataGridView
             If IsHexString(str) Then ' if paste only key without descrition of key
 
                 ' 0 = accepted, 3 = hex but the wrong length for this entry's key.
-                myERROR = If(str.Length = keyLength * 2, 0, 3)
+                myError = If(str.Length = keyLength * 2, 0, 3)
 
             Else
 
@@ -1923,7 +1923,7 @@ Public Class newDataGridView : Inherits DataGridView
                         str = Mid(str, 16, 16) & _
                             Mid(str, 33 + str.Length - len, newKeyLength * 2 - 16)
 
-                        If IsHexString(str) Then myERROR = If(str.Length = keyLength * 2, 0, 3)
+                        If IsHexString(str) Then myError = If(str.Length = keyLength * 2, 0, 3)
 
                     End If
 
@@ -1931,7 +1931,7 @@ Public Class newDataGridView : Inherits DataGridView
             End If
         End If
 
-        If myERROR = 0 Then
+        If myError = 0 Then
 
             For indx As Integer = 1 To CInt(str.Length / 2)
 
@@ -1987,22 +1987,22 @@ Public Class newDataGridView : Inherits DataGridView
     ''' Parses one or more entries in the text layout that Copy writes. All entries must belong to
     ''' the current cryption.
     ''' </summary>
-    Public Sub PasteRanges(ByVal str As String, ByRef myERROR As Byte, _
+    Public Sub PasteRanges(ByVal str As String, ByRef myError As Byte, _
                             ByRef myCryption As String)
 
 
         Dim myKeyStrings As New List(Of KeyString)
-        Dim len, indx, lenID As Integer
-        Dim strBuff, newID As String
+        Dim len, semicolon, keyLength As Integer
+        Dim nameField, entryText As String
         Dim ident, key As String
         Dim ch As Char
         Dim bt As Byte
         Dim myKeyStr As KeyString
-        Dim ind As Integer
+        Dim entryEnd As Integer
 
         Do
 
-            myERROR = 1
+            myError = 1
 
             If str.Length >= 38 Then
 
@@ -2012,7 +2012,7 @@ Public Class newDataGridView : Inherits DataGridView
 
                     If myCryption <> ReadKeys.currentCryption Then
 
-                        myERROR = 2
+                        myError = 2
 
                     Else
 
@@ -2022,20 +2022,20 @@ Public Class newDataGridView : Inherits DataGridView
 
                             If myCryption <> ReadKeys.currentCryption Then
 
-                                myERROR = 2
+                                myError = 2
 
                             Else
 
                                 ' Positions here follow the Copy layout: the crypt symbol at 1, CA
                                 ' at 3, ID at 5, provider at 8 and type at 15. The type decides
                                 ' the key length, and a zero length rejects the entry.
-                                lenID = ReadKeys.FindLength(Mid(str, 15, 2))
+                                keyLength = ReadKeys.FindLength(Mid(str, 15, 2))
 
-                                If lenID Then
+                                If keyLength Then
 
                                     ' #####  Length of key string ######
-                                    len = lenID * 2 + _
-                                           ((lenID \ 8) - 1) * 22 + 22
+                                    len = keyLength * 2 + _
+                                           ((keyLength \ 8) - 1) * 22 + 22
                                     If ReadKeys.currentCryption = My.Resources.BISS Then len += ColumnFreq.MaxInputLength + 1
                                     ' This is the minimum text length for one entry in the Copy
                                     ' format. The first line holds a 20-character prefix, 16 hex
@@ -2047,77 +2047,77 @@ Public Class newDataGridView : Inherits DataGridView
 
 
                                         ' ##### Length of key + description ######
-                                        indx = InStr(str, ";")
+                                        semicolon = InStr(str, ";")
 
-                                        ' indx is the position of the first ";", which closes the
+                                        ' semicolon is the position of the first ";", which closes the
                                         ' first line. The name sits between column 38 and that
                                         ' ";". For example, a ";" at 45 gives a name of 45 - 38 =
                                         ' 7 characters. A ";" before column 38 leaves the entry
                                         ' unreadable.
-                                        If indx >= 38 Then
+                                        If semicolon >= 38 Then
                                             ' ## Shift to check of KeyString ##
-                                            ind = If(str.Length > len + colNameMaxInputLength, InStr(str, vbCrLf & vbCrLf), str.Length + 1)
+                                            entryEnd = If(str.Length > len + colNameMaxInputLength, InStr(str, vbCrLf & vbCrLf), str.Length + 1)
                                             ' If the text is longer than one entry plus a full
                                             ' name, the entry ends at the first blank line.
                                             ' Otherwise the whole rest of the text is taken. Mid
-                                            ' up to ind + 3 includes the four CRLF characters, so
+                                            ' up to entryEnd + 3 includes the four CRLF characters, so
                                             ' str then starts at the next entry.
-                                            If ind Then
+                                            If entryEnd Then
 
                                                 ' ## Check of KeyString ##
-                                                newID = Mid(str, 1, ind + 3)
-                                                str = Mid(str, newID.Length + 1)
-                                                strBuff = Mid(newID, 38, indx - 16 - 22)
+                                                entryText = Mid(str, 1, entryEnd + 3)
+                                                str = Mid(str, entryText.Length + 1)
+                                                nameField = Mid(entryText, 38, semicolon - 16 - 22)
                                                 ' ## Removing of unnecessary characters ##
 
-                                                strBuff = ClearedName(strBuff)
+                                                nameField = ClearedName(nameField)
                                                 If ReadKeys.currentCryption = My.Resources.BISS Then
-                                                    If Strings.Len(strBuff) < 5 Then Exit Do
-                                                    If Not IsNumeric(Mid(strBuff, 1, 5)) Then Exit Do
+                                                    If Strings.Len(nameField) < 5 Then Exit Do
+                                                    If Not IsNumeric(Mid(nameField, 1, 5)) Then Exit Do
                                                 End If
 
                                                 ' This keeps the header and first key part, then
                                                 ' jumps to the ";". The name is removed before hex
                                                 ' filtering, so hex letters in a name cannot leak
                                                 ' into the key.
-                                                newID = Mid(newID, 3, 35) & Mid(newID, 38 + indx - 16 - 22)
+                                                entryText = Mid(entryText, 3, 35) & Mid(entryText, 38 + semicolon - 16 - 22)
 
                                                 key = Nothing
 
                                                 ' Only hex digits survive, which drops the spaces,
                                                 ' line breaks, ";" and the indentation of the
                                                 ' continuation rows.
-                                                For Each ch In newID
+                                                For Each ch In entryText
                                                     If Byte.TryParse(CStr(ch), Globalization.NumberStyles.HexNumber, Nothing, bt) Then key += ch
                                                 Next
-                                                newID = key
+                                                entryText = key
                                                 key = Nothing
 
                                                 ' 14 = CA 2 + ID 2 + provider 6 + type 2 + index 2.
                                                 ' The key follows from position 15.
-                                                If newID.Length = lenID * 2 + 14 Then
-                                                    ident = Mid(newID, 11, 2)
+                                                If entryText.Length = keyLength * 2 + 14 Then
+                                                    ident = Mid(entryText, 11, 2)
                                                     'if possible key
                                                     If ReadKeys.possibleKey(myCryption, Convert.ToByte(ident, 16)) Then
-                                                        myERROR = 0
+                                                        myError = 0
                                                         myKeyStr = New KeyString
 
                                                         With myKeyStr
                                                             .Cryption = ReadKeys.currentCryption
-                                                            .KeyLength = lenID
-                                                            .CA = Mid(newID, 1, 2)
-                                                            .ID = Mid(newID, 3, 2)
-                                                            .ProviderIdent = Mid(newID, 5, 6)
+                                                            .KeyLength = keyLength
+                                                            .CA = Mid(entryText, 1, 2)
+                                                            .ID = Mid(entryText, 3, 2)
+                                                            .ProviderIdent = Mid(entryText, 5, 6)
                                                             .Type = ident
-                                                            .Index = Mid(newID, 13, 2)
-                                                            .Key = Mid(newID, 15, lenID * 2)
-                                                            .ProviderName = strBuff
+                                                            .Index = Mid(entryText, 13, 2)
+                                                            .Key = Mid(entryText, 15, keyLength * 2)
+                                                            .ProviderName = nameField
                                                             ' In BISS text, the name field starts with a 5-digit
                                                             ' frequency and a separator. The name proper starts
                                                             ' at 7.
                                                             If .Cryption = My.Resources.BISS Then ' BISS needs in an additional processing !
-                                                                .Frequency = Mid(strBuff, 1, 5)
-                                                                .ProviderName = Mid(strBuff, 7)
+                                                                .Frequency = Mid(nameField, 1, 5)
+                                                                .ProviderName = Mid(nameField, 7)
                                                             End If
                                                         End With
                                                         myKeyStrings.Add(myKeyStr)
@@ -2135,13 +2135,13 @@ Public Class newDataGridView : Inherits DataGridView
                     End If
                 End If
             End If
-            ' One bad entry stops the whole paste and leaves myERROR non-zero, so nothing is added
+            ' One bad entry stops the whole paste and leaves myError non-zero, so nothing is added
             ' at all. Codes: 0 = ok, 1 = unreadable, 2 = a different cryption from the one shown.
-            If str = Nothing Or myERROR <> 0 Then Exit Do
+            If str = Nothing Or myError <> 0 Then Exit Do
 
         Loop
 
-        If myERROR = 0 Then AddInsertKeyStringsAndRanges(myKeyStrings)
+        If myError = 0 Then AddInsertKeyStringsAndRanges(myKeyStrings)
 
     End Sub
 
