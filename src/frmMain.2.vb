@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports Microsoft.Win32
 
 Partial Public Class frmMain

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-Imports System.Drawing
 Imports System.Security.Permissions
 
 ''' <summary>
