@@ -2290,7 +2290,7 @@ Public Class newDataGridView : Inherits DataGridView
 
                             IsPossibleKey = True
 
-                        Case 186 To 226, Keys.Multiply To Keys.Divide, Keys.Apps ' symbols of other languages
+                        Case Keys.Oem1 To Keys.Oem102, Keys.Multiply To Keys.Divide, Keys.Apps ' symbols of other languages
 
                             IsPossibleKey = True
 
@@ -2336,17 +2336,17 @@ Public Class newDataGridView : Inherits DataGridView
     End Function
 
     ''' <summary>
-    ''' Returns 255 if every character is a hex digit and 0 otherwise. An empty string returns 255.
+    ''' True if every character is a hex digit; an empty string is True as well.
     ''' </summary>
-    Private Function IsHexString(ByRef str As String) As Byte
+    Private Function IsHexString(ByRef str As String) As Boolean
 
         Dim bt As Byte = Nothing
 
         For Each ch As Char In str
-            If Not Byte.TryParse(CStr(ch), Globalization.NumberStyles.HexNumber, Nothing, bt) Then Return 0
+            If Not Byte.TryParse(CStr(ch), Globalization.NumberStyles.HexNumber, Nothing, bt) Then Return False
         Next
 
-        Return 255
+        Return True
 
     End Function
 
